@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Public Class frmAbout
 
     Private Sub frmAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        LogoPictureBox.Image = ButtonEditorMain.Icon.ToBitmap
+        LogoPictureBox.Image = My.Application.OpenForms(0).Icon.ToBitmap
 
         Text = "About " & My.Application.Info.Title
         LabelProductName.Text = My.Application.Info.ProductName

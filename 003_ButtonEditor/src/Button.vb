@@ -69,6 +69,30 @@ Public Class Button
     End Sub
 
     ''' <summary>
+    ''' The reverse of Save. The icon is loaded and the sound's full path kept only when the file is
+    ''' in the storage folder; SoundFile is "" otherwise.
+    ''' </summary>
+    Public Sub Load(ByVal oButton As XmlNode, ByVal storageFolder As String)
+        Dim e As XmlElement = CType(oButton, XmlElement)
+        Me.ID = CInt(e.GetAttribute("id"))
+        Me.Title = e.GetAttribute("title").Replace("\n", vbCrLf)
+        Me.IconFileName = e.GetAttribute("icon")
+        If Me.IconFileName <> "" AndAlso IO.File.Exists(IO.Path.Combine(storageFolder, Me.IconFileName)) Then
+            Me.Icon = New Bitmap(IO.Path.Combine(storageFolder, Me.IconFileName))
+        End If
+        If e.HasAttribute("gotoPage") Then Me.GotoPage = CInt(e.GetAttribute("gotoPage"))
+        If e.GetAttribute("hotkey") <> "" Then Me.HotKey = e.GetAttribute("hotkey")(0)
+        If e.HasAttribute("hardkey") Then Me.HardKey = CInt(e.GetAttribute("hardkey"))
+        Me.ExecPath = e.GetAttribute("execPath")
+        Me.SoundFileName = e.GetAttribute("sound")
+        Me.SoundFile = ""
+        If Me.SoundFileName <> "" AndAlso IO.File.Exists(IO.Path.Combine(storageFolder, Me.SoundFileName)) Then
+            Me.SoundFile = IO.Path.Combine(storageFolder, Me.SoundFileName)
+        End If
+        Me.Tag = e.InnerText
+    End Sub
+
+    ''' <summary>
     ''' Title "Go" CRLF "Home", tag "nav" and page 3 give "Go Home, nav, Page: 3".
     ''' </summary>
     Public Overrides Function ToString() As String

@@ -60,7 +60,7 @@ Partial Public Class ButtonPanel
                         If Me.CurrentPage.PageMode <> PagePresentationMode.BackgroundImage Then
                             RenderButton(iGr, button, True)
                         Else
-                            Dim r As Rectangle
+                            Dim r As Rectangle = button.Geometry
                             r.Width -= 1
                             r.Height -= 1
                             iGr.DrawRectangle(Me.WhitePen, r)
@@ -88,7 +88,7 @@ Partial Public Class ButtonPanel
                     RenderButton(iGr, Me.CurrentButton, False)
                     Me.Invalidate()
                 Else
-                    Dim r As Rectangle
+                    Dim r As Rectangle = Me.CurrentButton.Geometry
                     r.Width -= 1
                     r.Height -= 1
                     iGr.DrawRectangle(Me.DimPen, r)
@@ -227,8 +227,54 @@ Partial Public Class ButtonPanel
 
         rcText.Width -= 1
         rcText.Height -= 1
-        iGr.DrawRectangle(Me.borderPen, Me.ClientRectangle)
+        iGr.DrawRectangle(Me.borderPen, rcText)
         iGr.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Draws one button in its Geometry, one pixel in from the cell edge: a black frame with a
+    ''' raised bevel, or a sunken one with the content one pixel lower when pressed. Disabled
+    ''' buttons get dim bevels and a dim title. An icon sits centred above the title, which then
+    ''' uses the small font.
+    ''' </summary>
+    Private Sub RenderButton(ByVal g As Graphics, ByVal button As Button, ByVal pressed As Boolean)
+        Dim r As Rectangle = button.Geometry
+        r.Inflate(-1, -1)
+        If r.Width < 6 OrElse r.Height < 6 Then Exit Sub
+        Dim hiPen As Pen = If(button.Enabled, BorderHighlightPen, DisabledBorderHighlightPen)
+        Dim shPen As Pen = If(button.Enabled, BorderShadowPen, DisabledBorderShadowPen)
+        If pressed Then
+            Dim p As Pen = hiPen
+            hiPen = shPen
+            shPen = p
+        End If
+        Using bg As New SolidBrush(Me.BackColor)
+            g.FillRectangle(bg, button.Geometry)
+        End Using
+        g.DrawRectangle(borderPen, r.Left, r.Top, r.Width - 1, r.Height - 1)
+        g.DrawLine(hiPen, r.Left + 1, r.Top + 1, r.Right - 3, r.Top + 1)
+        g.DrawLine(hiPen, r.Left + 1, r.Top + 1, r.Left + 1, r.Bottom - 3)
+        g.DrawLine(shPen, r.Left + 1, r.Bottom - 2, r.Right - 2, r.Bottom - 2)
+        g.DrawLine(shPen, r.Right - 2, r.Top + 1, r.Right - 2, r.Bottom - 2)
+
+        Dim off As Integer = If(pressed, 1, 0)
+        Dim textRect As New RectangleF(r.Left + 3 + off, r.Top + 3 + off, r.Width - 6, r.Height - 6)
+        Dim fnt As Font = Me.txtFont
+        Dim sf As New StringFormat
+        sf.Alignment = StringAlignment.Center
+        sf.LineAlignment = StringAlignment.Center
+        If Not button.Icon Is Nothing Then
+            fnt = Me.txtSmallFont
+            Dim th As Integer = CInt(g.MeasureString("Xg", fnt).Height)
+            Dim side As Integer = Math.Min(Math.Min(button.Icon.Height, CInt(textRect.Height) - th), CInt(textRect.Width))
+            If side > 0 Then
+                g.DrawImage(button.Icon, New Rectangle(CInt(textRect.Left + (textRect.Width - side) / 2), CInt(textRect.Top), side, side))
+                textRect.Y += side
+                textRect.Height -= side
+            End If
+        End If
+        g.DrawString(button.Title, fnt, If(button.Enabled, Me.WhiteBrush, Me.DimBrush), textRect, sf)
+        sf.Dispose()
     End Sub
 
     Private Sub RepositionButtons()

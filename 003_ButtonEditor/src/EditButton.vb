@@ -131,7 +131,7 @@ Public Class EditButton
         hwbtnusedwarning.Text = ""
         If cmbHardKey.SelectedIndex > 0 Then
             ' HWButtonActions is read at SelectedIndex - 1, so hardware button 1 is entry 0.
-            Dim hwbtn As Button = ButtonXML.HWButtonActions.Item(cmbHardKey.SelectedIndex - 1)
+            Dim hwbtn As Button = ButtonXML.HWButtonActions(cmbHardKey.SelectedIndex - 1)
             If Not hwbtn Is Nothing Then
                 If hwbtn.Tag <> "" AndAlso hwbtn.Tag <> cmbTag.Text Then
                     hwbtnusedwarning.Text = cmbHardKey.Text & " already used for " & hwbtn.ToString

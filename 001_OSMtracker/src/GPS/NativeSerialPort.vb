@@ -56,7 +56,7 @@ Public Class NativeSerialPort
             readerThread.Start()
         End If
 
-        MyBase.Connect()
+        Return MyBase.Connect()
     End Function
 
     Public Overrides Sub Disconnect()

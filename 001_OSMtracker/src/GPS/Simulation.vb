@@ -62,6 +62,7 @@ Public Class Simulation
         SimTimer.Enabled = True
 
         RaiseConnected()
+        Return True
     End Function
 
     Public Overrides Sub RequestTimeSync()

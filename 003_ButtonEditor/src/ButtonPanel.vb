@@ -165,7 +165,8 @@ Partial Public Class ButtonPanel
         ' A new bitmap means a new panel size, so every auto-size page must be laid out again
         ' before it is shown.
         If m_bmpOffscreen Is Nothing Then
-            m_bmpOffscreen = New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height, Imaging.PixelFormat.Format16bppRgb565)
+            ' 32 bits: Mono's GDI+ cannot draw into a 16-bit (565) bitmap.
+            m_bmpOffscreen = New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height, Imaging.PixelFormat.Format32bppRgb)
             'loop all pages, set as not prepared
             For Each page In ButtonXML.Pages.Values
                 If page.PageMode = PagePresentationMode.DefaultAutoSize Then

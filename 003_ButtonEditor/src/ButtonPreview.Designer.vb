@@ -66,22 +66,22 @@ Partial Class ButtonPreview
         'DisplayLandscape
         '
         Me.DisplayLandscape.AutoSize = True
+        Me.DisplayLandscape.Checked = True
         Me.DisplayLandscape.Location = New System.Drawing.Point(70, 19)
         Me.DisplayLandscape.Name = "DisplayLandscape"
         Me.DisplayLandscape.Size = New System.Drawing.Size(78, 17)
         Me.DisplayLandscape.TabIndex = 22
+        Me.DisplayLandscape.TabStop = True
         Me.DisplayLandscape.Text = "Landscape"
         Me.DisplayLandscape.UseVisualStyleBackColor = True
         '
         'DisplayPortrait
         '
         Me.DisplayPortrait.AutoSize = True
-        Me.DisplayPortrait.Checked = True
         Me.DisplayPortrait.Location = New System.Drawing.Point(6, 19)
         Me.DisplayPortrait.Name = "DisplayPortrait"
         Me.DisplayPortrait.Size = New System.Drawing.Size(58, 17)
         Me.DisplayPortrait.TabIndex = 21
-        Me.DisplayPortrait.TabStop = True
         Me.DisplayPortrait.Text = "Portrait"
         Me.DisplayPortrait.UseVisualStyleBackColor = True
         '
@@ -186,7 +186,7 @@ Partial Class ButtonPreview
         Me.ButtonPanel1.BackColor = System.Drawing.Color.SlateGray
         Me.ButtonPanel1.Location = New System.Drawing.Point(251, 12)
         Me.ButtonPanel1.Name = "ButtonPanel1"
-        Me.ButtonPanel1.Size = New System.Drawing.Size(240, 320)
+        Me.ButtonPanel1.Size = New System.Drawing.Size(320, 240)
         Me.ButtonPanel1.TabIndex = 12
         Me.ButtonPanel1.TabStop = False
         Me.ButtonPanel1.Text = "ButtonPanel1"

@@ -5,10 +5,15 @@ Public Class BatteryStatus
 
     ''' <summary>
     ''' The charge in percent, for example "85%", or "--" when there is no battery or its charge is
-    ''' unknown.
+    ''' unknown (Mono's X11 driver does not report the power status).
     ''' </summary>
     Public Function GetBatteryStatusString() As String
-        Dim status As PowerStatus = SystemInformation.PowerStatus
+        Dim status As PowerStatus
+        Try
+            status = SystemInformation.PowerStatus
+        Catch ex As NotImplementedException
+            Return "--"
+        End Try
         If (status.BatteryChargeStatus And BatteryChargeStatus.NoSystemBattery) <> 0 _
             OrElse status.BatteryLifePercent < 0 OrElse status.BatteryLifePercent > 1 Then
             Return "--"

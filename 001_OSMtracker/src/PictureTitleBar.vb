@@ -231,7 +231,7 @@ Partial Public Class PictureTitleBar
         If doubleBuffer Is Nothing OrElse resized Then
             ' The bitmap matches the control size and the bars are laid out against it, so both
             ' are redone together.
-            doubleBuffer = New Drawing.Bitmap(Me.Width, Me.Height, Imaging.PixelFormat.Format16bppRgb565)
+            doubleBuffer = New Drawing.Bitmap(Me.Width, Me.Height, Imaging.PixelFormat.Format32bppRgb)
             RepositionBars() ' realign the bars
             ' no need to fill background as we are going to blit anyway
         End If

@@ -23,7 +23,9 @@ Public Class frmFileFolderSelectDialog
         Dim start As String = SelectedElement
         If showFiles AndAlso File.Exists(start) Then start = Path.GetDirectoryName(Path.GetFullPath(start))
         If start = "" OrElse Not Directory.Exists(start) Then start = Path.GetPathRoot(Path.GetFullPath("."))
-        ShowFolder(Path.GetFullPath(start))
+        start = Path.GetFullPath(start)
+        If start.Length > Path.GetPathRoot(start).Length Then start = start.TrimEnd(Path.DirectorySeparatorChar)
+        ShowFolder(start)
     End Sub
 
     ''' <summary>Lists ".." (below the root), the subfolders and, if asked for, the files.

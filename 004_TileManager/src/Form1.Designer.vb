@@ -104,7 +104,7 @@ Partial Class Form1
         '
         Me.Label10.Location = New System.Drawing.Point(99, 174)
         Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(30, 13)
+        Me.Label10.Size = New System.Drawing.Size(30, 17)
         Me.Label10.Text = "Lon:"
         '
         'Label9
@@ -146,7 +146,7 @@ Partial Class Form1
         '
         Me.Button5.Location = New System.Drawing.Point(196, 171)
         Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(41, 21)
+        Me.Button5.Size = New System.Drawing.Size(41, 23)
         Me.Button5.TabIndex = 6
         Me.Button5.Text = "get"
         '

@@ -9,7 +9,7 @@ Public Class Form1
             ' Application.Exit returns to this method, so Exit Sub is needed; otherwise
             ' SelectedIndex = 0 would run on an empty list.
             MsgBox("No tile providers with a storage directory defined. Exiting now.", MsgBoxStyle.Information)
-            Application.Exit()
+            BeginInvoke(New MethodInvoker(AddressOf Close)) ' ends the program once Load is over: under Mono, closing during Load fails
             Exit Sub
         End If
         zoom.Value = myTileManager.Zoom

@@ -6,10 +6,10 @@ Public Class Form1
             tileProvider.Items.Add(key)
         Next
         If tileProvider.Items.Count = 0 Then
-            ' Application.Exit returns to this method, so Exit Sub is needed; otherwise
-            ' SelectedIndex = 0 would run on an empty list.
+            ' The close comes after Load, so Exit Sub is needed; otherwise SelectedIndex = 0
+            ' would run on an empty list.
             MsgBox("No tile providers with a storage directory defined. Exiting now.", MsgBoxStyle.Information)
-            BeginInvoke(New MethodInvoker(AddressOf Close)) ' ends the program once Load is over: under Mono, closing during Load fails
+            BeginInvoke(New MethodInvoker(AddressOf Close))
             Exit Sub
         End If
         zoom.Value = myTileManager.Zoom

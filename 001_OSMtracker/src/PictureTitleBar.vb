@@ -70,7 +70,7 @@ Partial Public Class PictureTitleBar
     ''' </summary>
     Private satInUseCounts() As Integer = New Integer() {2, 3, 4, 6, 8}
 
-    Protected Sub New()
+    Public Sub New()
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         updateCounter = 0

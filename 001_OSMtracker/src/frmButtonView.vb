@@ -1,5 +1,9 @@
 Public Class frmButtonView
 
+    Private Sub ButtonPanel1_ButtonHitEx(ByRef button As Button) Handles ButtonPanel1.ButtonHitEx
+        Form1.logic.HandleButtonAction(button)
+    End Sub
+
     Private Sub ButtonPanel1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ButtonPanel1.KeyDown
         ' Keyboard shortcuts to execute button actions
         If e.KeyCode >= Keys.D0 AndAlso e.KeyCode <= Keys.D9 Then

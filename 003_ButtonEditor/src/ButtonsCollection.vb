@@ -5,6 +5,17 @@ Imports System.Xml
 Public Class ButtonsCollection
     Inherits Dictionary(Of Integer, Button)
 
+    ''' <summary>An empty slot gives Nothing.</summary>
+    Default Public Shadows Property Item(ByVal id As Integer) As Button
+        Get
+            If ContainsKey(id) Then Return MyBase.Item(id)
+            Return Nothing
+        End Get
+        Set(ByVal value As Button)
+            MyBase.Item(id) = value
+        End Set
+    End Property
+
     Public Sub Load(ByRef oButtons As XmlNode, ByVal storageFolder As String)
         Dim appPath As String = EmbeddedRessourcesSVN.GetAppPath
         For Each oButton As XmlNode In oButtons.SelectNodes("button")

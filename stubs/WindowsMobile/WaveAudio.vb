@@ -1,4 +1,4 @@
-' Stand-in for the WaveAudio library (WaveOut and Wave.MMSYSERR) that played sounds through the
+' Stand-in for the WaveAudio library (WaveOut, WaveIn and Wave.MMSYSERR) that played and recorded sounds through the
 ' device's waveOut API. There is no sound device here: it reads the WAV it is given, so Milliseconds
 ' is the clip's real length, and plays nothing.
 Imports System.IO
@@ -58,6 +58,40 @@ Namespace WaveAudio
                     r.ReadBytes(size + (size And 1))
                 End If
             Loop
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The recorder. There is no microphone here: a recording is silence of the asked length, written
+    ''' as a PCM WAV file in the asked rate and sample size.
+    ''' </summary>
+    Public Class WaveIn
+        Public Function Record(ByVal fileName As String, ByVal milliseconds As Integer, ByVal samplesPerSecond As Integer, ByVal bitsPerSample As Integer) As Wave.MMSYSERR
+            Dim blockAlign As Integer = bitsPerSample \ 8
+            Dim dataSize As Integer = CInt(CLng(samplesPerSecond) * milliseconds \ 1000) * blockAlign
+            Using w As New BinaryWriter(New FileStream(fileName, FileMode.Create))
+                w.Write("RIFF".ToCharArray())
+                w.Write(36 + dataSize)
+                w.Write("WAVEfmt ".ToCharArray())
+                w.Write(16)
+                w.Write(CShort(1))
+                w.Write(CShort(1))
+                w.Write(samplesPerSecond)
+                w.Write(samplesPerSecond * blockAlign)
+                w.Write(CShort(blockAlign))
+                w.Write(CShort(bitsPerSample))
+                w.Write("data".ToCharArray())
+                w.Write(dataSize)
+                ' Silence is 128 in 8-bit samples and 0 in 16-bit ones.
+                Dim silence(dataSize - 1) As Byte
+                If bitsPerSample = 8 Then
+                    For i As Integer = 0 To dataSize - 1
+                        silence(i) = 128
+                    Next
+                End If
+                w.Write(silence)
+            End Using
+            Return Wave.MMSYSERR.NOERROR
         End Function
     End Class
 

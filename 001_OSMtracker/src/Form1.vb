@@ -124,17 +124,18 @@ Public Class Form1
             Next
         End If
 
-        If logic.DrawTrack Then
+        Dim track As SingleLinkedList(Of GPXFile.OSMTrackPoint) = logic.GPX.GetTrackPoints()
+        If logic.DrawTrack AndAlso track IsNot Nothing Then
             Dim trackPen As New Pen(logic.TrackColor, 2)
             If trackCacheZoom <> zoom Then
-                For Each point As GPXFile.OSMTrackPoint In logic.GPX.GetTrackPoints()
+                For Each point As GPXFile.OSMTrackPoint In track
                     point.SetCache(-1, -1, False)
                 Next
                 trackCacheZoom = zoom
             End If
             Dim last As Point = Nothing
             Dim first As Boolean = True
-            For Each point As GPXFile.OSMTrackPoint In logic.GPX.GetTrackPoints()
+            For Each point As GPXFile.OSMTrackPoint In track
                 If point.tilePosX < 0 Then
                     Dim x As Integer = CInt(TileDownload.LonToTileX(point.Position.LonF, zoom) * 256)
                     Dim y As Integer = CInt(TileDownload.LatToTileY(point.Position.LatF, zoom) * 256)

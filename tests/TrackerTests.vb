@@ -1,0 +1,168 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Xml
+Imports OSMtracker
+Imports Xunit
+
+''' <summary>
+''' The tracker's window as a person uses it: menus, settings dialogs, the replayed NMEA recording,
+''' button presses and the map against the tile server stand-in.
+''' </summary>
+Public Class TrackerTests
+    Implements IDisposable
+
+    Private ReadOnly programFolder As String = AppDomain.CurrentDomain.BaseDirectory
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "tracker-" & Guid.NewGuid().ToString())
+    Private form As Form1
+
+    Public Sub New()
+        Directory.CreateDirectory(folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If form IsNot Nothing AndAlso Not form.IsDisposed Then form.Close()
+        File.Delete(Path.Combine(programFolder, "tileproviders.xml"))
+        File.Delete(Path.Combine(programFolder, "region.osm"))
+        Directory.Delete(folder, True)
+    End Sub
+
+    ''' <summary>Opens a dialog and, once it shows, lets the test fill and close it.</summary>
+    Private Shared Sub Answer(ByVal open As MenuItem, ByVal fill As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Modal AndAlso f.Visible Then
+                                           timer.Stop()
+                                           fill(f)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        open.PerformClick()
+        timer.Dispose()
+    End Sub
+
+    Private Shared Sub WaitFor(ByVal done As Func(Of Boolean))
+        Dim until As Date = Now.AddSeconds(10)
+        While Not done() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    Private Function Start() As TrackerLogic
+        form = New Form1
+        form.Show()
+        Answer(form.mnuGeneral, Sub(f)
+                                    CType(f, SettingsGeneral).lblStorageFolder.Text = folder
+                                    CType(f, SettingsGeneral).btnOK.PerformClick()
+                                End Sub)
+        Return Form1.logic
+    End Function
+
+    Private Sub PressKey(ByVal key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.ButtonView.ButtonPanel1, New Object() {New KeyEventArgs(key)})
+    End Sub
+
+    <Fact>
+    Public Sub ReplayedRecordingFillsTheViewsAndButtonsLogIntoFilesClosedOnExit()
+        Dim logic As TrackerLogic = Start()
+        Answer(form.mnuGPSSettings, Sub(f)
+                                        CType(f, SettingsGPS).cmbComPorts.Text = Path.Combine(programFolder, "..", "data", "gps-sample.nmea")
+                                        CType(f, SettingsGPS).btnOK.PerformClick()
+                                    End Sub)
+        WaitFor(Function() form.GPSView.lblInfo3.Text.StartsWith("Speed 41.5"))
+        Assert.Contains("Lat 48.117300 Lon 11.516667", form.GPSView.lblInfo1.Text)
+        Assert.Contains("Speed 41.5 km/h, Sat 8", form.GPSView.lblInfo3.Text)
+
+        logic.ShowPage(2)
+        Assert.True(ButtonXML.Pages(2).Buttons(1).Enabled)
+        PressKey(Keys.D1)
+        Assert.Equal(1, ButtonXML.CurrentPageID)
+        form.mnuExit.PerformClick()
+
+        Dim ns As New XmlNamespaceManager(New NameTable)
+        ns.AddNamespace("gpx", "http://www.topografix.com/GPX/1/1")
+        Dim waypoints As New XmlDocument
+        waypoints.Load(Directory.GetFiles(folder, "*-wp.gpx")(0))
+        Assert.Equal("amenity=restaurant", waypoints.SelectSingleNode("//gpx:wpt/gpx:name", ns).InnerText)
+        Dim track As New XmlDocument
+        track.Load(Directory.GetFiles(folder, "*-tp.gpx")(0))
+        Assert.NotEmpty(track.SelectNodes("//gpx:trk/gpx:trkseg/gpx:trkpt", ns))
+    End Sub
+
+    <Fact>
+    Public Sub ButtonActionsTurnPagesZoomWithinBoundsAndMakeTextAndVoiceWaypoints()
+        Dim logic As TrackerLogic = Start()
+        Dim pages As Integer = ButtonXML.Pages.Count
+        logic.HandleButtonAction(New OSMtracker.Button With {.Tag = "__prev"})
+        Assert.Equal(pages, ButtonXML.CurrentPageID)
+        logic.HandleButtonAction(New OSMtracker.Button With {.Tag = "__next"})
+        Assert.Equal(1, ButtonXML.CurrentPageID)
+        logic.HandleButtonAction(New OSMtracker.Button With {.Tag = "__goto", .GotoPage = 3})
+        Assert.Equal(3, ButtonXML.CurrentPageID)
+        logic.Zoom = MAX_ZOOM
+        logic.HandleButtonAction(New OSMtracker.Button With {.Tag = "__zoomin"})
+        Assert.Equal(MAX_ZOOM, logic.Zoom)
+
+        For Each text As String In New String() {"", "Bench"}
+            Dim answer As Timer = New Timer With {.Interval = 100}
+            AddHandler answer.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms
+                                            If f.Modal AndAlso f.Visible Then
+                                                answer.Stop()
+                                                For Each c As Control In f.Controls
+                                                    If TypeOf c Is TextBox Then c.Text = text
+                                                Next
+                                                f.DialogResult = DialogResult.OK
+                                                Exit For
+                                            End If
+                                        Next
+                                    End Sub
+            answer.Start()
+            logic.HandleButtonAction(New OSMtracker.Button With {.Tag = "_customtext"})
+        Next
+        Assert.Equal(1, logic.GPX.GetWayPointsCount())
+        Assert.Equal("Bench", logic.GPX.GetWayPoints().GetLast().Name)
+
+        logic.MaxRecordSeconds = 1
+        logic.SamplesPerSecond = 22050
+        logic.BitsPerSample = 16
+        logic.HandleButtonAction(New OSMtracker.Button With {.Tag = "_voicerec"})
+        Dim recording As String = Path.Combine(folder, logic.GPX.GetWayPoints().GetLast().LinkHref)
+        Assert.Equal(44 + 22050 * 2, New FileInfo(recording).Length)
+        Dim player As New WaveAudio.WaveOut
+        player.Play(recording, 0, 0, 0)
+        Assert.Equal(1000, player.Milliseconds())
+    End Sub
+
+    <Fact>
+    Public Sub MapDownloadsTheTilesAroundTheCentreAndAClickNamesThePOI()
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Dim server As New TileServer.Server(port)
+        File.Copy(Path.Combine(programFolder, "..", "data", "osm", "region.osm"), Path.Combine(programFolder, "region.osm"), True)
+        Call New TileProviders().AddTileProvider("Stand-in", folder, "http://127.0.0.1:" & port & "/", "5", "17", True)
+        Try
+            Dim logic As TrackerLogic = Start()
+            Answer(form.mnuMapSettings, Sub(f)
+                                            CType(f, SettingsMap).chkDownloadTiles.Checked = True
+                                            CType(f, SettingsMap).btnOK.PerformClick()
+                                        End Sub)
+            form.mnuMap.PerformClick()
+            form.MapView.Refresh()
+            Assert.True(File.Exists(TileDownload.GetTilePath(folder, logic.Zoom, 1 << (logic.Zoom - 1), 1 << (logic.Zoom - 1))))
+
+            Dim center As New MouseEventArgs(MouseButtons.Left, 1, form.MapView.Width \ 2, form.MapView.Height \ 2, 0)
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.MapView, New Object() {center})
+            Dim messages As IList = CType(GetType(PictureTitleBar).GetField("messageList", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form.TitleBar), IList)
+            Assert.StartsWith("Cafe", CStr(CallByName(messages(messages.Count - 1), "Message", CallType.Get)))
+        Finally
+            server.Stop()
+        End Try
+    End Sub
+End Class

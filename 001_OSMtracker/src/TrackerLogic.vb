@@ -49,6 +49,7 @@ Public Class TrackerLogic
     Private centered As Boolean = False
     Private lastTrackPoint As Date = Date.MinValue
     Private tileProviderIndex As Integer = 0
+    Private gpsMessage As String = ""
 
     Public Sub New(ByVal mainForm As Form1)
         form = mainForm
@@ -78,6 +79,7 @@ Public Class TrackerLogic
             Catch ex As Exception
             End Try
         End If
+        form.TitleBar.ResetMessage(gpsMessage)
         Try
             If GPSDriver = "Intermediate" Then
                 GPS = New IntermediateDriver
@@ -90,7 +92,8 @@ Public Class TrackerLogic
             End If
             GPS.Connect()
         Catch ex As Exception
-            form.TitleBar.SetMessage2("GPS: " & ex.Message, Color.Red)
+            gpsMessage = "GPS: " & ex.Message
+            form.TitleBar.SetMessage2(gpsMessage, Color.Red)
         End Try
     End Sub
 

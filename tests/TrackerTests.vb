@@ -28,7 +28,7 @@ Public Class TrackerTests
     End Sub
 
     ''' <summary>Opens a dialog and, once it shows, lets the test fill and close it.</summary>
-    Private Shared Sub Answer(ByVal open As MenuItem, ByVal fill As Action(Of Form))
+    Private Shared Sub Answer(ByVal open As Action, ByVal fill As Action(Of Form))
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
@@ -40,7 +40,7 @@ Public Class TrackerTests
                                    Next
                                End Sub
         timer.Start()
-        open.PerformClick()
+        open()
         timer.Dispose()
     End Sub
 
@@ -55,7 +55,7 @@ Public Class TrackerTests
     Private Function Start() As TrackerLogic
         form = New Form1
         form.Show()
-        Answer(form.mnuGeneral, Sub(f)
+        Answer(AddressOf form.mnuGeneral.PerformClick, Sub(f)
                                     CType(f, SettingsGeneral).lblStorageFolder.Text = folder
                                     CType(f, SettingsGeneral).btnOK.PerformClick()
                                 End Sub)
@@ -69,7 +69,7 @@ Public Class TrackerTests
     <Fact>
     Public Sub ReplayedRecordingFillsTheViewsAndButtonsLogIntoFilesClosedOnExit()
         Dim logic As TrackerLogic = Start()
-        Answer(form.mnuGPSSettings, Sub(f)
+        Answer(AddressOf form.mnuGPSSettings.PerformClick, Sub(f)
                                         CType(f, SettingsGPS).cmbComPorts.Text = Path.Combine(programFolder, "..", "data", "gps-sample.nmea")
                                         CType(f, SettingsGPS).btnOK.PerformClick()
                                     End Sub)
@@ -108,21 +108,13 @@ Public Class TrackerTests
         Assert.Equal(MAX_ZOOM, logic.Zoom)
 
         For Each text As String In New String() {"", "Bench"}
-            Dim answer As Timer = New Timer With {.Interval = 100}
-            AddHandler answer.Tick, Sub()
-                                        For Each f As Form In Application.OpenForms
-                                            If f.Modal AndAlso f.Visible Then
-                                                answer.Stop()
-                                                For Each c As Control In f.Controls
-                                                    If TypeOf c Is TextBox Then c.Text = text
-                                                Next
-                                                f.DialogResult = DialogResult.OK
-                                                Exit For
-                                            End If
-                                        Next
-                                    End Sub
-            answer.Start()
-            logic.HandleButtonAction(New OSMtracker.Button With {.Tag = "_customtext"})
+            Answer(Sub() logic.HandleButtonAction(New OSMtracker.Button With {.Tag = "_customtext"}), _
+                   Sub(f)
+                       For Each c As Control In f.Controls
+                           If TypeOf c Is TextBox Then c.Text = text
+                       Next
+                       f.DialogResult = DialogResult.OK
+                   End Sub)
         Next
         Assert.Equal(1, logic.GPX.GetWayPointsCount())
         Assert.Equal("Bench", logic.GPX.GetWayPoints().GetLast().Name)
@@ -149,7 +141,7 @@ Public Class TrackerTests
         Call New TileProviders().AddTileProvider("Stand-in", folder, "http://127.0.0.1:" & port & "/", "5", "17", True)
         Try
             Dim logic As TrackerLogic = Start()
-            Answer(form.mnuMapSettings, Sub(f)
+            Answer(AddressOf form.mnuMapSettings.PerformClick, Sub(f)
                                             CType(f, SettingsMap).chkDownloadTiles.Checked = True
                                             CType(f, SettingsMap).btnOK.PerformClick()
                                         End Sub)

@@ -75,15 +75,33 @@ Public Class ButtonEditorTests
     End Sub
 
     <Fact>
-    Public Sub DeleteIsRefusedWhileLinkedAndUpDownRewriteGotoLinks()
-        Dim form As BE.ButtonEditorMain = Browse(SampleFile())
-        form.lstPages.SelectedIndex = 1
+    Public Sub DeleteAndUpFollowTheLinksOfEveryButtonOfEveryPage()
+        Dim file As String = SampleFile()
+        Dim links As String = "<button id=""1"" gotoPage=""2"">__goto</button><button id=""2"" gotoPage=""4"">__goto</button>" &
+            "<button id=""3"">amenity=cafe</button><button id=""4"">amenity=pub</button><button id=""12"" gotoPage=""5"">__goto</button>"
+        System.IO.File.WriteAllText(file, "<pages><page id=""1"" title=""A"">" & links & "</page><page id=""2"" title=""B"" />" &
+            "<page id=""3"" title=""C"" /><page id=""4"" title=""D"" /><page id=""5"" title=""E"" /></pages>")
+        Dim form As BE.ButtonEditorMain = Browse(file)
+        Dim gotoPages As Func(Of String) = Function() String.Join(",", BE.ButtonXML.Pages(1).Buttons.Values.Select(Function(b) b.GotoPage))
+        form.lstPages.SelectedIndex = 4
         Dim driver As New DialogDriver(form, "")
         form.btnDelPage.PerformClick()
         driver.Stop()
         Assert.Equal(1, driver.Seen.Count)
-        Assert.Equal(3, BE.ButtonXML.Pages.Count)
+        Assert.Equal(5, BE.ButtonXML.Pages.Count)
+        form.lstPages.SelectedIndex = 2
+        form.btnDelPage.PerformClick()
+        Assert.Equal("2,3,0,0,4", gotoPages())
+        form.lstPages.SelectedIndex = 3
+        form.btnUp.PerformClick()
+        Assert.Equal("D", BE.ButtonXML.Pages(4).Title)
+        Assert.Equal("2,4,0,0,3", gotoPages())
+        form.Close()
+    End Sub
 
+    <Fact>
+    Public Sub UpAndDownRewriteGotoLinks()
+        Dim form As BE.ButtonEditorMain = Browse(SampleFile())
         form.lstPages.SelectedIndex = 0
         form.btnDown.PerformClick()
         Assert.Equal("B", BE.ButtonXML.Pages(1).Title)
@@ -116,18 +134,27 @@ Public Class ButtonEditorTests
         Assert.Same(b, BE.ButtonXML.HWButtonActions(2))
         Assert.Equal(2, BE.ButtonXML.KeyActions.Where(Function(k) k.HotKey = "x"c).Count())
 
+        ' A goto page that is no number is told and the dialog stays open until one is typed.
         ed = New BE.EditButton(b)
-        ed.Show()
-        ed.txtHotkey.Text = ""
-        ed.cmbTag.Text = "__goto"
-        ed.cmbGotoPage.Text = "two"
         Dim driver As New DialogDriver(ed, "")
-        ed.btnOK.PerformClick()
+        Dim typing As New Timer With {.Interval = 300}
+        Dim clicks As Integer = 0
+        AddHandler typing.Tick, Sub()
+                                    If clicks Mod 2 = 1 OrElse Not ed.Visible Then Return
+                                    clicks += 1
+                                    ed.txtHotkey.Text = ""
+                                    ed.cmbTag.Text = "__goto"
+                                    ed.cmbGotoPage.Text = If(clicks = 1, "two", "2")
+                                    ed.btnOK.PerformClick()
+                                    clicks += 1
+                                End Sub
+        typing.Start()
+        Assert.Equal(DialogResult.OK, ed.ShowDialog())
+        typing.Stop()
         driver.Stop()
-        Assert.Equal(1, driver.Seen.Count)
-        Assert.Equal(-1, b.GotoPage)
+        Assert.Contains(":Invalid GotoPage-number!|", Assert.Single(driver.Seen))
+        Assert.Equal(2, b.GotoPage)
         Assert.Equal(1, BE.ButtonXML.KeyActions.Where(Function(k) k.HotKey = "x"c).Count())
-        ed.Close()
     End Sub
 
     <Fact>

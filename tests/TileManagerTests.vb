@@ -76,12 +76,16 @@ Public Class TileManagerTests
     End Sub
 
     <Fact>
-    Public Sub FormListsProvidersAndGetDownloadsMissingTilesOnce()
-        SavedManager().TileProviders.AddTileProvider("No folder", "", url, "5", "17", True)
+    Public Sub FormListsProvidersWithFoldersAndGetDownloadsTheChosenOnesMissingTilesOnce()
+        Dim others As New TileManager.TileProviders
+        others.AddTileProvider("No folder", "", url, "3", "9", True)
+        others.AddTileProvider("Alpha", Path.Combine(folder, "alpha"), url, "5", "17", True)
+        SavedManager()
         Dim form As New TileManager.Form1
         form.Show()
         Dim list As ComboBox = CType(form.Controls("tileProvider"), ComboBox)
-        Assert.Equal(New Object() {"Stand-in"}, list.Items.Cast(Of Object).ToArray())
+        Assert.Equal(New Object() {"Alpha", "Stand-in"}, list.Items.Cast(Of Object).ToArray())
+        list.SelectedIndex = 1
         form.Controls("txtLat").Text = "52.52"
         form.Controls("txtLon").Text = "13,40"
         CType(form.Controls("radian"), NumericUpDown).Value = 2

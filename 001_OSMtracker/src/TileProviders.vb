@@ -43,6 +43,11 @@ Public Class TileProviders
         Return True
     End Function
 
+    ''' <summary>Makes the provider of that name current; False, and no change, when there is none.</summary>
+    Public Function GotoProvider(ByVal name As String) As Boolean
+        Return GotoProvider(providers.FindIndex(Function(q) q.Name = name))
+    End Function
+
     Public Function GetCurrentName() As String
         Return providers(current).Name
     End Function

@@ -82,7 +82,7 @@ Public Class ButtonEditorMain
             Dim p As Page
             For i As Integer = 1 To ButtonXML.Pages.Count
                 p = ButtonXML.Pages.Item(i)
-                For j As Integer = 1 To p.Buttons.Count
+                For Each j As Integer In p.Buttons.Keys
                   If p.Buttons.ContainsKey(j) AndAlso p.Buttons.Item(j).GotoPage = lstPagesIndex Then
                       MsgBox("The page you want to delete is reverenced on page " & CStr(p.ID) & " in button " & CStr(j),MsgBoxStyle.Exclamation)
                       Return
@@ -97,13 +97,14 @@ Public Class ButtonEditorMain
 
             Dim p2 As Page
             ' Example: deleting page 3 of 5 makes pages 4 and 5 into 3 and 4, and a link to 5 on
-            ' those pages becomes 4.
+            ' any page becomes 4.
             For i As Integer = lstPagesIndex + 1 To ButtonXML.Pages.Count
                 p2 = ButtonXML.Pages.Item(i)
                 p2.ID -= 1
                 p_new.Add(p2.ID, p2)
-
-                For j As Integer = 1 To p2.Buttons.Count
+            Next
+            For Each p2 In p_new.Values
+                For Each j As Integer In p2.Buttons.Keys
                     If p2.Buttons.ContainsKey(j) AndAlso p2.Buttons.Item(j).GotoPage > lstPagesIndex Then
                         p2.Buttons.Item(j).GotoPage -= 1
                     End If
@@ -164,7 +165,7 @@ Public Class ButtonEditorMain
 
             Dim p3 As Page = ButtonXML.Pages.Item(i)
             ' Button keys can have gaps, so each key is checked before it is read.
-            For j As Integer = 1 To p3.Buttons.Count
+            For Each j As Integer In p3.Buttons.Keys
                 ' ElseIf keeps a link changed by the first branch from being changed back by the
                 ' second.
                 If p3.Buttons.ContainsKey(j) AndAlso p3.Buttons.Item(j).GotoPage = p1.ID Then
@@ -183,14 +184,14 @@ Public Class ButtonEditorMain
         p_new.Add(p2.ID, p2)
 
         'Swap references in the same pages
-        For j As Integer = 1 To p1.Buttons.Count
+        For Each j As Integer In p1.Buttons.Keys
             If p1.Buttons.ContainsKey(j) AndAlso p1.Buttons.Item(j).GotoPage = p1.ID Then
                 p1.Buttons.Item(j).GotoPage = p2.ID
             ElseIf p1.Buttons.ContainsKey(j) AndAlso p1.Buttons.Item(j).GotoPage = p2.ID Then
                 p1.Buttons.Item(j).GotoPage = p1.ID
             End If
         Next
-        For j As Integer = 1 To p2.Buttons.Count
+        For Each j As Integer In p2.Buttons.Keys
             If p2.Buttons.ContainsKey(j) AndAlso p2.Buttons.Item(j).GotoPage = p1.ID Then
                 p2.Buttons.Item(j).GotoPage = p2.ID
             ElseIf p2.Buttons.ContainsKey(j) AndAlso p2.Buttons.Item(j).GotoPage = p2.ID Then
@@ -202,7 +203,7 @@ Public Class ButtonEditorMain
             Dim p As Page = ButtonXML.Pages.Item(i)
             p_new.Add(p.ID, p)
 
-            For j As Integer = 1 To p.Buttons.Count
+            For Each j As Integer In p.Buttons.Keys
                 If p.Buttons.ContainsKey(j) AndAlso p.Buttons.Item(j).GotoPage = p1.ID Then
                     p.Buttons.Item(j).GotoPage = p2.ID
                 ElseIf p.Buttons.ContainsKey(j) AndAlso p.Buttons.Item(j).GotoPage = p2.ID Then

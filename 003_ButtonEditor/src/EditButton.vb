@@ -46,7 +46,6 @@ Public Class EditButton
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
-        DialogResult = Windows.Forms.DialogResult.OK
         button.Title = txtTitle.Text
         button.Tag = cmbTag.Text
         button.IconFileName = txtIconFilename.Text
@@ -95,7 +94,7 @@ Public Class EditButton
             button.ExecPath = txtExecPath.Text
         End If
 
-
+        DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 

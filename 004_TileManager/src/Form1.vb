@@ -55,7 +55,7 @@ Public Class Form1
     End Sub
 
     Private Sub tileProvider_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tileProvider.SelectedIndexChanged
-        myTileManager.TileProviders.GotoProvider(tileProvider.SelectedIndex)
+        myTileManager.TileProviders.GotoProvider(CStr(tileProvider.SelectedItem))
         zoom.Minimum = myTileManager.TileProviders.GetCurrentMinZoom
         zoom.Maximum = myTileManager.TileProviders.GetCurrentMaxZoom
     End Sub

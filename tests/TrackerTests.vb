@@ -27,17 +27,15 @@ Public Class TrackerTests
         Directory.Delete(folder, True)
     End Sub
 
-    ''' <summary>Opens a dialog and, once it shows, lets the test fill and close it.</summary>
+    ''' <summary>Opens a dialog and, once it shows, lets the test fill and close the newest dialog.</summary>
     Private Shared Sub Answer(ByVal open As Action, ByVal fill As Action(Of Form))
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms
-                                       If f.Modal AndAlso f.Visible Then
-                                           timer.Stop()
-                                           fill(f)
-                                           Exit For
-                                       End If
-                                   Next
+                                   Dim newest As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                                   If newest IsNot Nothing Then
+                                       timer.Stop()
+                                       fill(newest)
+                                   End If
                                End Sub
         timer.Start()
         open()
@@ -62,17 +60,35 @@ Public Class TrackerTests
         Return Form1.logic
     End Function
 
+    Private Shared Sub Click(ByVal control As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, New Object() {EventArgs.Empty})
+    End Sub
+
     Private Sub PressKey(ByVal key As Keys)
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.ButtonView.ButtonPanel1, New Object() {New KeyEventArgs(key)})
     End Sub
 
     <Fact>
     Public Sub ReplayedRecordingFillsTheViewsAndButtonsLogIntoFilesClosedOnExit()
-        Dim logic As TrackerLogic = Start()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            LogReplayedRecordingAndExit()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    Private Sub ConnectGPS(ByVal port As String)
         Answer(AddressOf form.mnuGPSSettings.PerformClick, Sub(f)
-                                        CType(f, SettingsGPS).cmbComPorts.Text = Path.Combine(programFolder, "..", "data", "gps-sample.nmea")
+                                        CType(f, SettingsGPS).cmbComPorts.Text = port
                                         CType(f, SettingsGPS).btnOK.PerformClick()
                                     End Sub)
+    End Sub
+
+    Private Sub LogReplayedRecordingAndExit()
+        Dim logic As TrackerLogic = Start()
+        ConnectGPS(Path.Combine(programFolder, "..", "data", "gps-sample.nmea"))
         WaitFor(Function() form.GPSView.lblInfo3.Text.StartsWith("Speed 41.5"))
         Assert.Contains("Lat 48.117300 Lon 11.516667", form.GPSView.lblInfo1.Text)
         Assert.Contains("Speed 41.5 km/h, Sat 8", form.GPSView.lblInfo3.Text)
@@ -81,6 +97,10 @@ Public Class TrackerTests
         Assert.True(ButtonXML.Pages(2).Buttons(1).Enabled)
         PressKey(Keys.D1)
         Assert.Equal(1, ButtonXML.CurrentPageID)
+        ' A GPS that can't be opened takes the fix from the page shown.
+        logic.ShowPage(2)
+        ConnectGPS("COM9")
+        Assert.False(ButtonXML.Pages(2).Buttons(1).Enabled)
         form.mnuExit.PerformClick()
 
         Dim ns As New XmlNamespaceManager(New NameTable)
@@ -91,6 +111,34 @@ Public Class TrackerTests
         Dim track As New XmlDocument
         track.Load(Directory.GetFiles(folder, "*-tp.gpx")(0))
         Assert.NotEmpty(track.SelectNodes("//gpx:trk/gpx:trkseg/gpx:trkpt", ns))
+        Assert.Equal("545.4", track.SelectSingleNode("//gpx:trkpt/gpx:ele", ns).InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub ZoomHotkeysWorkAWaypointStaysOnItsPageAndTheGraphAndKeyboardFollowTheSettings()
+        Dim logic As TrackerLogic = Start()
+        Application.DoEvents()
+        Assert.True(form.ButtonView.ButtonPanel1.Focused)
+        Dim zoom As Integer = logic.Zoom
+        PressKey(Keys.I)
+        Assert.Equal(zoom + 1, logic.Zoom)
+        PressKey(Keys.O)
+        Assert.Equal(zoom, logic.Zoom)
+
+        Answer(AddressOf form.mnuGeneral.PerformClick, Sub(f)
+                                    CType(f, SettingsGeneral).chkAutoPageOne.Checked = False
+                                    CType(f, SettingsGeneral).measuringunits.Text = "mp/h"
+                                    CType(f, SettingsGeneral).btnOK.PerformClick()
+                                End Sub)
+        ConnectGPS(Path.Combine(programFolder, "..", "data", "gps-sample.nmea"))
+        WaitFor(Function() form.GPSView.lblInfo3.Text.StartsWith("Speed 25.8"))
+        Assert.Equal("mp/h", form.GPSView.SpeedGraph.Unit)
+        Application.DoEvents()
+        Assert.True(form.ButtonView.ButtonPanel1.Focused)
+        PressKey(Keys.D1)
+        PressKey(Keys.D1)
+        Assert.Equal(2, ButtonXML.CurrentPageID)
+        Assert.Equal(1, logic.GPX.GetWayPointsCount())
     End Sub
 
     <Fact>
@@ -142,8 +190,13 @@ Public Class TrackerTests
         Try
             Dim logic As TrackerLogic = Start()
             Answer(AddressOf form.mnuMapSettings.PerformClick, Sub(f)
-                                            CType(f, SettingsMap).chkDownloadTiles.Checked = True
-                                            CType(f, SettingsMap).btnOK.PerformClick()
+                                            Dim settings As SettingsMap = CType(f, SettingsMap)
+                                            settings.chkDownloadTiles.Checked = True
+                                            Answer(Sub() Click(settings.trackColorPreview), Sub(c)
+                                                                                                CType(c, ColorChooser).namedColorsComboBox.SelectedItem = "Lime"
+                                                                                                CType(c, ColorChooser).menuItem_OK.PerformClick()
+                                                                                            End Sub)
+                                            settings.btnOK.PerformClick()
                                         End Sub)
             form.mnuMap.PerformClick()
             form.MapView.Refresh()
@@ -153,6 +206,27 @@ Public Class TrackerTests
             GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.MapView, New Object() {center})
             Dim messages As IList = CType(GetType(PictureTitleBar).GetField("messageList", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form.TitleBar), IList)
             Assert.StartsWith("Cafe", CStr(CallByName(messages(messages.Count - 1), "Message", CallType.Get)))
+
+            ' A walk that goes on after the map was drawn is drawn whole, in the colour picked by name.
+            For i As Integer = 0 To 11
+                logic.GPX.AddTrackPoint(New GPS.GPS_POSITION With {.FixType = 1, .Latitude = 0.0001 * i, .Longitude = 0.0003 * i}, Now)
+                If i = 0 Then form.MapView.Refresh()
+            Next
+            Dim map As New Bitmap(form.MapView.Width, form.MapView.Height)
+            form.MapView.DrawToBitmap(map, New Rectangle(Point.Empty, map.Size))
+            ' The last point, 0.0033 degrees east of the centre, lies 77 pixels right of it at zoom 15.
+            Dim reach As Integer = 0
+            For x As Integer = 0 To map.Width - 1
+                For y As Integer = 0 To map.Height - 1
+                    If map.GetPixel(x, y).ToArgb() = Color.Lime.ToArgb() Then reach = Math.Max(reach, x - map.Width \ 2)
+                Next
+            Next
+            Assert.InRange(reach, 76, 78)
+
+            ' At zoom 0 the world is one tile.
+            logic.Zoom = 0
+            form.MapView.Refresh()
+            Assert.Equal(New String() {TileDownload.GetTilePath(folder, 0, 0, 0)}, Directory.GetFiles(Path.Combine(folder, "0"), "*.png", SearchOption.AllDirectories))
         Finally
             server.Stop()
         End Try

@@ -38,7 +38,7 @@ Public Class ColorChooser
         ' Clearing the selection from the slider handler raises this event with -1, which must be
         ' skipped.
         If Not namedColorsComboBox.SelectedIndex = -1 Then
-            colorPreview.BackColor = Color.FromArgb(namedColors(namedColorsComboBox.SelectedIndex))
+            colorPreview.BackColor = Color.FromArgb(255, Color.FromArgb(namedColors(namedColorsComboBox.SelectedIndex)))
             comboBoxChange = True
             rSlider.Value = colorPreview.BackColor.R
             gSlider.Value = colorPreview.BackColor.G

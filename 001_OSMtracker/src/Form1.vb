@@ -30,6 +30,7 @@ Public Class Form1
         Next
         logic = New TrackerLogic(Me)
         ShowView(ButtonView)
+        AddHandler Application.Idle, AddressOf Application_Idle
     End Sub
 
     ''' <summary>Shows the map (Nothing or MapView), the button view or the GPS view.</summary>
@@ -90,7 +91,18 @@ Public Class Form1
         Close()
     End Sub
 
+    ''' <summary>
+    ''' Under Mono a closed dialog leaves the keyboard nowhere: while the button view shows and the
+    ''' main window is active, or no window is (no window manager), its panel takes the keyboard
+    ''' back once no dialog is open.
+    ''' </summary>
+    Private Sub Application_Idle(ByVal sender As Object, ByVal e As EventArgs)
+        If ButtonView.Visible AndAlso Not ButtonView.ButtonPanel1.Focused AndAlso (ActiveForm Is Nothing OrElse ActiveForm Is Me) _
+            AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal) Then ButtonView.ButtonPanel1.Focus()
+    End Sub
+
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        RemoveHandler Application.Idle, AddressOf Application_Idle
         logic.Shutdown()
     End Sub
 
@@ -116,8 +128,10 @@ Public Class Form1
         layerTileY = CInt(Math.Floor(mapTop / 256))
 
         If logic.TileProviders.Count > 0 Then
-            For tx As Integer = layerTileX To CInt(Math.Floor((mapLeft + w) / 256))
-                For ty As Integer = layerTileY To CInt(Math.Floor((mapTop + h) / 256))
+            ' Only the 2^zoom by 2^zoom tiles of the world exist.
+            Dim lastTile As Integer = (1 << zoom) - 1
+            For tx As Integer = Math.Max(0, layerTileX) To Math.Min(lastTile, CInt(Math.Floor((mapLeft + w) / 256)))
+                For ty As Integer = Math.Max(0, layerTileY) To Math.Min(lastTile, CInt(Math.Floor((mapTop + h) / 256)))
                     Dim image As Bitmap = GetTile(tx, ty, zoom)
                     If image IsNot Nothing Then g.DrawImage(image, CInt(tx * 256 - mapLeft), CInt(ty * 256 - mapTop))
                 Next

@@ -106,7 +106,7 @@ Public MustInherit Class GPXFile
     Public Class OSMTrackPoint
         Public Position As MAP_POSITION
 
-        Public tilePosX As Integer
+        Public tilePosX As Integer = -1
         Public tilePosY As Integer
         Public skipPaint As Boolean = False
 

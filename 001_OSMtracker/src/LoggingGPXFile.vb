@@ -103,7 +103,7 @@ Public Class LoggingGPXFile
         currentTrackPoints.Add(New OSMTrackPoint(New MAP_POSITION(position)))
 
         trackPointStreamWriter.Write("<trkpt lat=" & Chr(34) & position.Latitude.ToString("0.0000000", myCultureInfo) & Chr(34) & " lon=" & Chr(34) & position.Longitude.ToString("0.0000000", myCultureInfo) & Chr(34) & ">" _
-        & "<ele>" & position.AltitudeWRTSeaLevel & "</ele>" _
+        & "<ele>" & position.AltitudeWRTSeaLevel.ToString(myCultureInfo) & "</ele>" _
         & "<time>" & time.ToUniversalTime.ToString("yyyy-MM-ddTHH:mm:ssZ", myCultureInfo) & "</time>")
 
         If (gpxWithDoP) Then

@@ -9,12 +9,14 @@ Public Class SpeedGraph
     Public Const MaxSpeeds As Integer = 120
 
     Private speeds As New System.Collections.Generic.List(Of Double)
+    ''' <summary>The unit of the speeds, written beside the maximum.</summary>
+    Public Unit As String = "km/h"
 
     Public Sub New()
         SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.UserPaint Or ControlStyles.ResizeRedraw, True)
     End Sub
 
-    ''' <summary>Adds the newest speed (km/h) and redraws.</summary>
+    ''' <summary>Adds the newest speed, in Unit, and redraws.</summary>
     Public Sub AddSpeed(ByVal speed As Double)
         speeds.Add(speed)
         If speeds.Count > MaxSpeeds Then speeds.RemoveAt(0)
@@ -35,7 +37,7 @@ Public Class SpeedGraph
             If s > top Then top = s
         Next
         Using f As New Font("Arial", 8, FontStyle.Regular), b As New SolidBrush(Color.White)
-            g.DrawString(top.ToString("0") & " km/h", f, b, 2, 2)
+            g.DrawString(top.ToString("0") & " " & Unit, f, b, 2, 2)
         End Using
 
         Dim pts(speeds.Count - 1) As Point

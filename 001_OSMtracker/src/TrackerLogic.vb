@@ -95,6 +95,9 @@ Public Class TrackerLogic
             gpsMessage = "GPS: " & ex.Message
             form.TitleBar.SetMessage2(gpsMessage, Color.Red)
         End Try
+        ' The page and the views follow the new GPS's fix state.
+        ShowPage(ButtonXML.CurrentPageID)
+        UpdatePosition()
     End Sub
 
     Private Sub PreventSleep()
@@ -147,6 +150,7 @@ Public Class TrackerLogic
             .lblInfo2.Text = String.Format(OSMFile.myCultureInfo, "Altitude {0:0} m", p.AltitudeWRTSeaLevel)
             .lblInfo3.Text = String.Format(OSMFile.myCultureInfo, "Speed {0:0.0} {1}, Sat {2}, DoP {3:0.0}", speed, MeasuringUnit, p.SatelliteCount, p.PositionDilutionOfPrecision)
             .lblInfo4.Text = "Time " & p.UTCTime.ToString("yyyy-MM-dd HH:mm:ss") & " UTC"
+            .SpeedGraph.Unit = MeasuringUnit
             .SpeedGraph.AddSpeed(speed)
         End With
         If GPS.HasFix Then

@@ -60,12 +60,13 @@ Public Class TrackerTests
         Return Form1.logic
     End Function
 
-    Private Shared Sub Click(ByVal control As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, New Object() {EventArgs.Empty})
+    ''' <summary>Raises a control's event through its protected On method, e.g. "OnClick", as a person's input would.</summary>
+    Private Shared Sub Raise(ByVal control As Control, ByVal onMethod As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(onMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, New Object() {e})
     End Sub
 
     Private Sub PressKey(ByVal key As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.ButtonView.ButtonPanel1, New Object() {New KeyEventArgs(key)})
+        Raise(form.ButtonView.ButtonPanel1, "OnKeyDown", New KeyEventArgs(key))
     End Sub
 
     <Fact>
@@ -192,7 +193,7 @@ Public Class TrackerTests
             Answer(AddressOf form.mnuMapSettings.PerformClick, Sub(f)
                                             Dim settings As SettingsMap = CType(f, SettingsMap)
                                             settings.chkDownloadTiles.Checked = True
-                                            Answer(Sub() Click(settings.trackColorPreview), Sub(c)
+                                            Answer(Sub() Raise(settings.trackColorPreview, "OnClick", EventArgs.Empty), Sub(c)
                                                                                                 CType(c, ColorChooser).namedColorsComboBox.SelectedItem = "Lime"
                                                                                                 CType(c, ColorChooser).menuItem_OK.PerformClick()
                                                                                             End Sub)
@@ -203,7 +204,7 @@ Public Class TrackerTests
             Assert.True(File.Exists(TileDownload.GetTilePath(folder, logic.Zoom, 1 << (logic.Zoom - 1), 1 << (logic.Zoom - 1))))
 
             Dim center As New MouseEventArgs(MouseButtons.Left, 1, form.MapView.Width \ 2, form.MapView.Height \ 2, 0)
-            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form.MapView, New Object() {center})
+            Raise(form.MapView, "OnMouseUp", center)
             Dim messages As IList = CType(GetType(PictureTitleBar).GetField("messageList", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form.TitleBar), IList)
             Assert.StartsWith("Cafe", CStr(CallByName(messages(messages.Count - 1), "Message", CallType.Get)))
 

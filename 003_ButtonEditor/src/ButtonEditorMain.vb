@@ -164,7 +164,7 @@ Public Class ButtonEditorMain
             p_new.Add(i, ButtonXML.Pages.Item(i))
 
             Dim p3 As Page = ButtonXML.Pages.Item(i)
-            ' Button keys can have gaps, so each key is checked before it is read.
+            ' Button keys can have gaps, so the loops walk the keys themselves.
             For Each j As Integer In p3.Buttons.Keys
                 ' ElseIf keeps a link changed by the first branch from being changed back by the
                 ' second.

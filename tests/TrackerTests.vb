@@ -118,7 +118,7 @@ Public Class TrackerTests
     <Fact>
     Public Sub ZoomHotkeysWorkAWaypointStaysOnItsPageAndTheGraphAndKeyboardFollowTheSettings()
         Dim logic As TrackerLogic = Start()
-        Application.DoEvents()
+        WaitFor(Function() form.ButtonView.ButtonPanel1.Focused)
         Assert.True(form.ButtonView.ButtonPanel1.Focused)
         Dim zoom As Integer = logic.Zoom
         PressKey(Keys.I)
@@ -134,7 +134,7 @@ Public Class TrackerTests
         ConnectGPS(Path.Combine(programFolder, "..", "data", "gps-sample.nmea"))
         WaitFor(Function() form.GPSView.lblInfo3.Text.StartsWith("Speed 25.8"))
         Assert.Equal("mp/h", form.GPSView.SpeedGraph.Unit)
-        Application.DoEvents()
+        WaitFor(Function() form.ButtonView.ButtonPanel1.Focused)
         Assert.True(form.ButtonView.ButtonPanel1.Focused)
         PressKey(Keys.D1)
         PressKey(Keys.D1)

@@ -42,10 +42,15 @@ Public Class TrackerTests
         timer.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Runs the program's message loop until done or 10 s: Mono's DoEvents raises no Idle, so the
+    ''' wait raises it as the program's loop does once its queue is empty.
+    ''' </summary>
     Private Shared Sub WaitFor(ByVal done As Func(Of Boolean))
         Dim until As Date = Now.AddSeconds(10)
         While Not done() AndAlso Now < until
             Application.DoEvents()
+            Application.RaiseIdle(EventArgs.Empty)
             Threading.Thread.Sleep(20)
         End While
     End Sub

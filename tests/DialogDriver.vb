@@ -10,6 +10,7 @@ Public Class DialogDriver
     Private WithEvents timer As New Timer With {.Interval = 200}
     Private answers As Queue(Of String)
     Private mainForm As Form
+    Private clicked As Form
     Public Seen As New List(Of String)
 
     Public Sub New(ByVal main As Form, ByVal ParamArray answers As String())
@@ -19,8 +20,10 @@ Public Class DialogDriver
     End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
-        For Each f As Form In Application.OpenForms
+        ' The newest dialog is the one on top; one whose button click is still waiting is left alone.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse()
             If f Is mainForm OrElse Not f.Visible OrElse Not f.Modal Then Continue For
+            If f Is clicked Then Exit For
             ' Mono's message box draws its text itself: it is read from the form's field.
             Dim message As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Seen.Add(f.Text & ":" & If(message Is Nothing, "", message.GetValue(f) & "|") & String.Join("|", Texts(f).ToArray()))
@@ -30,7 +33,13 @@ Public Class DialogDriver
                 f.DialogResult = DialogResult.Cancel
             ElseIf name IsNot Nothing Then
                 name.Text = answer
-                CType(Find(f, Function(c) c.Text = "Open" OrElse c.Text = "Save"), System.Windows.Forms.Button).PerformClick()
+                ' The click comes after this tick, so that a message box it opens is answered by a later one.
+                Dim confirm As System.Windows.Forms.Button = CType(Find(f, Function(c) c.Text = "Open" OrElse c.Text = "Save"), System.Windows.Forms.Button)
+                clicked = f
+                f.BeginInvoke(New MethodInvoker(Sub()
+                                                    clicked = Nothing
+                                                    confirm.PerformClick()
+                                                End Sub))
             Else
                 f.DialogResult = DialogResult.OK
             End If

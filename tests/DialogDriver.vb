@@ -20,10 +20,12 @@ Public Class DialogDriver
     End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
-        ' The newest dialog is the one on top; one whose button click is still waiting is left alone.
+        ' The newest dialog is the one on top. One whose Open or Save is clicked is left alone until
+        ' it hides, unless a message box it opened has been answered since.
         For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse()
             If f Is mainForm OrElse Not f.Visible OrElse Not f.Modal Then Continue For
             If f Is clicked Then Exit For
+            clicked = Nothing
             ' Mono's message box draws its text itself: it is read from the form's field.
             Dim message As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Seen.Add(f.Text & ":" & If(message Is Nothing, "", message.GetValue(f) & "|") & String.Join("|", Texts(f).ToArray()))
@@ -36,15 +38,19 @@ Public Class DialogDriver
                 ' The click comes after this tick, so that a message box it opens is answered by a later one.
                 Dim confirm As System.Windows.Forms.Button = CType(Find(f, Function(c) c.Text = "Open" OrElse c.Text = "Save"), System.Windows.Forms.Button)
                 clicked = f
-                f.BeginInvoke(New MethodInvoker(Sub()
-                                                    clicked = Nothing
-                                                    confirm.PerformClick()
-                                                End Sub))
+                RemoveHandler f.VisibleChanged, AddressOf Hidden
+                AddHandler f.VisibleChanged, AddressOf Hidden
+                f.BeginInvoke(New MethodInvoker(AddressOf confirm.PerformClick))
             Else
                 f.DialogResult = DialogResult.OK
             End If
             Exit For
         Next
+    End Sub
+
+    ''' <summary>A file dialog is shown again, by the same form, for the next file.</summary>
+    Private Sub Hidden(ByVal sender As Object, ByVal e As EventArgs)
+        If sender Is clicked AndAlso Not clicked.Visible Then clicked = Nothing
     End Sub
 
     Private Shared Function Find(ByVal parent As Control, ByVal fits As Func(Of Control, Boolean)) As Control

@@ -48,7 +48,7 @@ Public Class DialogDriver
         Next
     End Sub
 
-    ''' <summary>A file dialog is shown again, by the same form, for the next file.</summary>
+    ''' <summary>Mono shows a file dialog again in the same form: once the clicked one hides, it may be answered anew.</summary>
     Private Sub Hidden(ByVal sender As Object, ByVal e As EventArgs)
         If sender Is clicked AndAlso Not clicked.Visible Then clicked = Nothing
     End Sub

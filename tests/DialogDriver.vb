@@ -22,30 +22,27 @@ Public Class DialogDriver
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
         ' The newest dialog is the one on top. One whose Open or Save is clicked is left alone until
         ' it hides, unless a message box it opened has been answered since.
-        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse()
-            If f Is mainForm OrElse Not f.Visible OrElse Not f.Modal Then Continue For
-            If f Is clicked Then Exit For
-            clicked = Nothing
-            ' Mono's message box draws its text itself: it is read from the form's field.
-            Dim message As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            Seen.Add(f.Text & ":" & If(message Is Nothing, "", message.GetValue(f) & "|") & String.Join("|", Texts(f).ToArray()))
-            Dim answer As String = If(answers.Count > 0, answers.Dequeue(), Nothing)
-            Dim name As Control = Find(f, Function(c) TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
-            If answer Is Nothing Then
-                f.DialogResult = DialogResult.Cancel
-            ElseIf name IsNot Nothing Then
-                name.Text = answer
-                ' The click comes after this tick, so that a message box it opens is answered by a later one.
-                Dim confirm As System.Windows.Forms.Button = CType(Find(f, Function(c) c.Text = "Open" OrElse c.Text = "Save"), System.Windows.Forms.Button)
-                clicked = f
-                RemoveHandler f.VisibleChanged, AddressOf Hidden
-                AddHandler f.VisibleChanged, AddressOf Hidden
-                f.BeginInvoke(New MethodInvoker(AddressOf confirm.PerformClick))
-            Else
-                f.DialogResult = DialogResult.OK
-            End If
-            Exit For
-        Next
+        Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(d) d IsNot mainForm AndAlso d.Visible AndAlso d.Modal)
+        If f Is Nothing OrElse f Is clicked Then Return
+        clicked = Nothing
+        ' Mono's message box draws its text itself: it is read from the form's field.
+        Dim message As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Seen.Add(f.Text & ":" & If(message Is Nothing, "", message.GetValue(f) & "|") & String.Join("|", Texts(f).ToArray()))
+        Dim answer As String = If(answers.Count > 0, answers.Dequeue(), Nothing)
+        Dim name As Control = Find(f, Function(c) TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
+        If answer Is Nothing Then
+            f.DialogResult = DialogResult.Cancel
+        ElseIf name IsNot Nothing Then
+            name.Text = answer
+            ' The click comes after this tick, so that a message box it opens is answered by a later one.
+            Dim confirm As System.Windows.Forms.Button = CType(Find(f, Function(c) c.Text = "Open" OrElse c.Text = "Save"), System.Windows.Forms.Button)
+            clicked = f
+            RemoveHandler f.VisibleChanged, AddressOf Hidden
+            AddHandler f.VisibleChanged, AddressOf Hidden
+            f.BeginInvoke(New MethodInvoker(AddressOf confirm.PerformClick))
+        Else
+            f.DialogResult = DialogResult.OK
+        End If
     End Sub
 
     ''' <summary>Mono shows a file dialog again in the same form: once the clicked one hides, it may be answered anew.</summary>

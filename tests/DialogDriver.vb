@@ -21,7 +21,7 @@ Public Class DialogDriver
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
         ' The newest dialog is the one on top. One whose Open or Save is clicked is left alone until
-        ' it hides, unless a message box it opened has been answered since.
+        ' it hides, unless it refused the name or a message box it opened has been answered since.
         Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(d) d IsNot mainForm AndAlso d.Visible AndAlso d.Modal)
         If f Is Nothing OrElse f Is clicked Then Return
         clicked = Nothing
@@ -39,7 +39,12 @@ Public Class DialogDriver
             clicked = f
             RemoveHandler f.VisibleChanged, AddressOf Hidden
             AddHandler f.VisibleChanged, AddressOf Hidden
-            f.BeginInvoke(New MethodInvoker(AddressOf confirm.PerformClick))
+            f.BeginInvoke(New MethodInvoker(Sub()
+                                                f.DialogResult = DialogResult.None
+                                                confirm.PerformClick()
+                                                ' A name the dialog refused leaves it open, to be answered again.
+                                                If f.DialogResult = DialogResult.None Then clicked = Nothing
+                                            End Sub))
         Else
             f.DialogResult = DialogResult.OK
         End If

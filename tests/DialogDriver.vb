@@ -20,11 +20,9 @@ Public Class DialogDriver
     End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
-        ' The newest dialog is the one on top. One whose Open or Save is clicked is left alone until
-        ' it hides, unless it refused the name or a message box it opened has been answered since.
+        ' The newest dialog is the one on top. One whose Open or Save click is still to come is left alone.
         Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(d) d IsNot mainForm AndAlso d.Visible AndAlso d.Modal)
         If f Is Nothing OrElse f Is clicked Then Return
-        clicked = Nothing
         ' Mono's message box draws its text itself: it is read from the form's field.
         Dim message As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Seen.Add(f.Text & ":" & If(message Is Nothing, "", message.GetValue(f) & "|") & String.Join("|", Texts(f).ToArray()))
@@ -37,22 +35,15 @@ Public Class DialogDriver
             ' The click comes after this tick, so that a message box it opens is answered by a later one.
             Dim confirm As System.Windows.Forms.Button = CType(Find(f, Function(c) c.Text = "Open" OrElse c.Text = "Save"), System.Windows.Forms.Button)
             clicked = f
-            RemoveHandler f.VisibleChanged, AddressOf Hidden
-            AddHandler f.VisibleChanged, AddressOf Hidden
+            ' Once the click is done the dialog has closed (Mono's modal loop ends right after the
+            ' message that closes it) or is open to be answered again, as after a refused name.
             f.BeginInvoke(New MethodInvoker(Sub()
-                                                f.DialogResult = DialogResult.None
                                                 confirm.PerformClick()
-                                                ' A name the dialog refused leaves it open, to be answered again.
-                                                If f.DialogResult = DialogResult.None Then clicked = Nothing
+                                                clicked = Nothing
                                             End Sub))
         Else
             f.DialogResult = DialogResult.OK
         End If
-    End Sub
-
-    ''' <summary>Mono shows a file dialog again in the same form: once the clicked one hides, it may be answered anew.</summary>
-    Private Sub Hidden(ByVal sender As Object, ByVal e As EventArgs)
-        If sender Is clicked AndAlso Not clicked.Visible Then clicked = Nothing
     End Sub
 
     Private Shared Function Find(ByVal parent As Control, ByVal fits As Func(Of Control, Boolean)) As Control

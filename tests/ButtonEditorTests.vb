@@ -115,6 +115,20 @@ Public Class ButtonEditorTests
         form.lstPages.SelectedIndex = 2
         form.btnDelPage.PerformClick()
         Assert.Equal(2, form.lstPages.Items.Count)
+
+        ' A goto page that is no number is told and the page keeps its title and goto page.
+        form.lstPages.SelectedIndex = 0
+        form.txtTitle.Text = "New"
+        form.txtGotoPage.Text = "x"
+        Dim driver As New DialogDriver(form, "")
+        form.btnSavePageTitle.PerformClick()
+        driver.Stop()
+        Assert.Contains(":Invalid GotoPage-number!|", Assert.Single(driver.Seen))
+        Assert.Equal("B", BE.ButtonXML.Pages(1).Title)
+        form.txtGotoPage.Text = "2"
+        form.btnSavePageTitle.PerformClick()
+        Assert.Equal("New", BE.ButtonXML.Pages(1).Title)
+        Assert.Equal(2, BE.ButtonXML.Pages(1).GotoPage)
         form.Close()
     End Sub
 
@@ -192,7 +206,21 @@ Public Class ButtonEditorTests
         Assert.True(raised.GetBrightness() > before.GetPixel(g1.Right - 3, g1.Bottom - 3).GetBrightness())
         Assert.NotEqual(raised, before.GetPixel(g2.Left + 2, g2.Top + 2))
 
-        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, New Object() {New MouseEventArgs(MouseButtons.Left, 1, g1.Left + 10, g1.Top + 10, 0)})
+        Dim mouse As Action(Of String, Rectangle) = Sub(onMethod, r) GetType(Control).GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, New Object() {New MouseEventArgs(MouseButtons.Left, 1, r.Left + 10, r.Top + 10, 0)})
+        mouse("OnMouseDown", g1)
         Assert.True(shot().GetPixel(g1.Left + 2, g1.Top + 2).GetBrightness() < raised.GetBrightness())
+
+        ' On a page shown as its image, pressing outlines the button in white and releasing in dim blue.
+        Dim imagePage As New BE.Page With {.ID = 2, .PageMode = BE.PagePresentationMode.BackgroundImage, .PageImage = New Bitmap(320, 240)}
+        Dim g3 As New Rectangle(40, 50, 60, 30)
+        imagePage.Buttons.Add(1, New BE.Button With {.ID = 1, .Tag = "__next", .Geometry = g3})
+        BE.ButtonXML.Pages.Add(2, imagePage)
+        BE.ButtonXML.CurrentPageID = 2
+        panel.SetupPage(False)
+        shot()
+        mouse("OnMouseDown", g3)
+        Assert.Equal(Color.White.ToArgb(), shot().GetPixel(g3.Left, g3.Bottom - 2).ToArgb())
+        mouse("OnMouseUp", g3)
+        Assert.Equal(Color.FromArgb(139, 159, 178).ToArgb(), shot().GetPixel(g3.Right - 2, g3.Top).ToArgb())
     End Sub
 End Class

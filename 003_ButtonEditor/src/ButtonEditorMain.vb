@@ -219,9 +219,14 @@ Public Class ButtonEditorMain
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSavePageTitle.Click
         If ButtonXML.Pages.ContainsKey(ButtonXML.CurrentPageID) Then
             Dim p As Page = ButtonXML.Pages.Item(ButtonXML.CurrentPageID)
+            ' A goto field that holds no integer is told, and the page is left as it was.
+            Dim gotoPage As Integer
+            If Not Integer.TryParse(txtGotoPage.Text, gotoPage) Then
+                MsgBox("Invalid GotoPage-number!")
+                Exit Sub
+            End If
             p.Title = txtTitle.Text
-            ' Throws if the goto field does not hold an integer.
-            p.GotoPage = Integer.Parse(txtGotoPage.Text)
+            p.GotoPage = gotoPage
             ButtonEditor.ButtonPreview.ButtonPanel1.SetupPage(ButtonEditor.ButtonPreview.CheckBox1.Checked)
         End If
     End Sub

@@ -8,6 +8,11 @@ Partial Class ButtonPanel
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        If disposing Then
+            For Each item As IDisposable In New IDisposable() {borderPen, DimBrush, DimPen, WhiteBrush, WhitePen, BorderHighlightPen, BorderShadowPen, DisabledBorderShadowPen, txtFont, txtSmallFont, m_bmpOffscreen}
+                If item IsNot Nothing Then item.Dispose()
+            Next
+        End If
         MyBase.Dispose(disposing)
     End Sub
 

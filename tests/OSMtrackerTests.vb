@@ -24,7 +24,7 @@ Public Class OSMtrackerTests
         log.AddTrackPoint(pos, t)
         pos.Latitude = 48.2
         log.AddTrackPoint(pos, t.AddSeconds(1))
-        log.AddWayPoint(pos, t, "Fish & <Chips>", "", "")
+        log.AddWayPoint(pos, t, "Fish & <Chips>", "with peas", "fish & chips.wav")
         log.Save()
 
         Dim ns As XmlNamespaceManager = Nothing
@@ -43,6 +43,8 @@ Public Class OSMtrackerTests
         Dim merged As XmlDocument = LoadGpx(target, ns)
         Assert.Equal(2, merged.SelectNodes("//gpx:trkpt", ns).Count)
         Assert.Equal("Fish & <Chips>", merged.SelectSingleNode("/gpx:gpx/gpx:wpt/gpx:name", ns).InnerText)
+        Assert.Equal("with peas", merged.SelectSingleNode("/gpx:gpx/gpx:wpt/gpx:cmt", ns).InnerText)
+        Assert.Equal("fish & chips.wav", merged.SelectSingleNode("/gpx:gpx/gpx:wpt/gpx:link/@href", ns).Value)
         For Each f As String In Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(name) & "*")
             File.Delete(f)
         Next
@@ -81,11 +83,32 @@ Public Class OSMtrackerTests
         Using bmp As New Bitmap(256, 256), g As Graphics = Graphics.FromImage(bmp)
             osm.drawOsmLayer(g, 8191, 8191, 14, 256, 256)
         End Using
-        ' lat 0, lon 0 at zoom 14 is pixel (2^21, 2^21); lon 0.002 is 23 px east.
-        Const c As Integer = 2097152
+        ' lat 0, lon 0 at zoom 14 is world pixel (2^21, 2^21), 256 px from the corner of tile 8191;
+        ' lon 0.002 is 23 px east.
+        Const c As Integer = 256
         Assert.Equal("Cafe" & vbCrLf & "amenity=cafe" & vbCrLf & "opening_hours=Mo-Fr 08:00-18:00", osm.osmInfo(c + 9, c - 9))
         Assert.Equal(vbCrLf & "shop=kiosk", osm.osmInfo(c + 23, c))
         Assert.Equal("", osm.osmInfo(c + 12, c))
+    End Sub
+
+    <Fact>
+    Public Sub OsmFilesCutInsideANodeOrWithABadCoordinateLoadWhatTheyCan()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "osm-" & Guid.NewGuid().ToString()) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(dir)
+        File.WriteAllText(dir & "region.osm", "<osm>" & vbLf & "<node id='1' lat='0' lon='0'>" & vbLf & "<tag k='name' v='Cafe'/>" & vbLf & "</node>" & vbLf &
+                          "<node id='2' lat='1' lon='1'>" & vbLf & "<tag k='name' v='Cut'/>" & vbLf)
+        Dim osm As OSMtracker.OSMFile = Nothing
+        Assert.True(Task.Run(Sub() osm = New OSMtracker.OSMFile(dir, dir)).Wait(10000), "the load ends at the end of the file")
+        Assert.Equal(2, osm.getNodesCount())
+
+        File.WriteAllText(dir & "user-poi.osm", "<osm>" & vbLf & "<node id='3' lat='north' lon='0'>" & vbLf & "</node>" & vbLf)
+        Dim driver As New DialogDriver(New Form, "")
+        osm.load("user-poi")
+        driver.Stop()
+        Assert.Contains("osm file load error", Assert.Single(driver.Seen))
+        File.Open(dir & "user-poi.osm", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+        Assert.True(Task.Run(Sub() osm.load("region")).Wait(10000), "another thread may load")
+        Directory.Delete(dir, True)
     End Sub
 
     <Fact>
@@ -170,6 +193,16 @@ Public Class OSMtrackerTests
         settings.Close()
         Directory.Delete(root, True)
         Assert.Equal(Path.Combine(root, "maps") & Path.DirectorySeparatorChar, box.Text)
+    End Sub
+
+    <Fact>
+    Public Sub GPSSettingsKeepTheBaudRateWhenNoneIsPicked()
+        Dim settings As New OSMtracker.SettingsGPS
+        settings.PopulatecomList("COM1", 1234)
+        settings.Show()
+        settings.btnOK.PerformClick()
+        Assert.Equal(DialogResult.OK, settings.DialogResult)
+        Assert.Equal(1234, settings.Baudrate)
     End Sub
 
     ''' <summary>Raises KeyDown on the control as a key press would.</summary>

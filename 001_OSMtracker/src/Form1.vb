@@ -109,7 +109,7 @@ Public Class Form1
     ''' <summary>A click on the map names the POI under it in the title bar.</summary>
     Private Sub MapView_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MapView.MouseUp
         If logic.POIs Is Nothing Then Exit Sub
-        Dim info As String = logic.POIs.osmInfo(CInt(e.X + mapLeft), CInt(e.Y + mapTop))
+        Dim info As String = logic.POIs.osmInfo(CInt(e.X + mapLeft - layerTileX * 256), CInt(e.Y + mapTop - layerTileY * 256))
         If info <> "" Then TitleBar.SetMessage(info.Replace(vbCrLf, ", "))
     End Sub
 

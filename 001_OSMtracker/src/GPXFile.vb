@@ -79,7 +79,7 @@ Public MustInherit Class GPXFile
         End Function
 
         ''' <summary>
-        ''' Elements follow the GPX 1.1 wpt sequence: ele, time, name, link, then hdop, vdop, pdop.
+        ''' Elements follow the GPX 1.1 wpt sequence: ele, time, name, cmt, link, then hdop, vdop, pdop.
         ''' LinkHref must not be Nothing; an empty string omits the link element.
         ''' </summary>
         Public Function ToXML(ByVal gpxWithDoP As Boolean) As String
@@ -87,8 +87,9 @@ Public MustInherit Class GPXFile
             & "<ele>" & Ele & "</ele>" _
             & "<time>" & Time & "</time>" _
             & "<name>" & Encode(Name) & "</name>"
+            If Comment <> "" Then res &= "<cmt>" & Encode(Comment) & "</cmt>"
             If LinkHref.Length > 0 Then
-                res = res & "<link href=" & Chr(34) & LinkHref & Chr(34) & " />"
+                res = res & "<link href=" & Chr(34) & Encode(LinkHref) & Chr(34) & " />"
             End If
             If gpxWithDoP Then
                 res &= "<hdop>" & HorizontalDilutionOfPrecision.ToString(myCultureInfo) & "</hdop>" _

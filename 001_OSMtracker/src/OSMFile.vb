@@ -114,7 +114,7 @@ Public Class OSMFile
                 iconName = "misc" & IO.Path.DirectorySeparatorChar & "information.png"
             ElseIf (pAttr0.StartsWith("max")) Then
                 iconName = "vehicle" & IO.Path.DirectorySeparatorChar & "restrictions.png"
-            ElseIf (iconName = "") Then
+            ElseIf (iconName = defName) Then
                 If File.Exists(iconPath & "tracker" & IO.Path.DirectorySeparatorChar & pAttr0 & ".png") Then
                     iconName = "tracker" & IO.Path.DirectorySeparatorChar & pAttr0 & ".png"
                 End If
@@ -326,10 +326,11 @@ Public Class OSMFile
         Dim pos1 As Integer
         Dim xmlBuffer() As String
         Dim inBuffer As String
+        Dim streamIn As StreamReader = Nothing
+        osmfile_mutex.WaitOne()
         Try
-            Dim streamIn As New StreamReader(New FileStream(pathName & fileName & ".osm", FileMode.Open))
+            streamIn = New StreamReader(New FileStream(pathName & fileName & ".osm", FileMode.Open))
 
-            osmfile_mutex.WaitOne()
             While streamIn.EndOfStream = False
                 inBuffer = streamIn.ReadLine()
                 pos1 = InStr(inBuffer, "<node id=")
@@ -346,14 +347,17 @@ Public Class OSMFile
                             ReDim Preserve xmlBuffer(xmlBuffer.GetLength(0))
                             xmlBuffer(xmlBuffer.GetLength(0) - 1) = inBuffer
                         End If
-                    Loop While (pos1 <= 0)
+                    ' A file that ends inside a node ends the node there.
+                    Loop While (pos1 <= 0) AndAlso (inBuffer IsNot Nothing)
                     parseOsmNode(xmlBuffer)
                 End If
             End While
-            osmfile_mutex.ReleaseMutex()
-            streamIn.Close()
         Catch e As Exception
             MsgBox("osm file load error:" & vbCrLf & pathName & fileName & ".osm" & vbCrLf & e.Message)
+        Finally
+            ' An error, too, closes the file and lets go of the mutex.
+            If streamIn IsNot Nothing Then streamIn.Close()
+            osmfile_mutex.ReleaseMutex()
         End Try
     End Sub
 
@@ -427,6 +431,7 @@ Public Class OSMFile
                     gPoint.X = posX - CInt(mImage.Width / 2)
                     gPoint.Y = posY - CInt(mImage.Height / 2)
                     g.DrawImage(mImage, gPoint.X, gPoint.Y)
+                    mImage.Dispose()
                 Else
                     iconName = ""
                 End If
@@ -454,6 +459,9 @@ Public Class OSMFile
 
             g.DrawString(myString, myFont, myBrush, posX + 5, gY)
         End If
+        gpen.Dispose()
+        myBrush.Dispose()
+        myFont.Dispose()
 
     End Sub
 
@@ -507,8 +515,9 @@ Public Class OSMFile
 
 
     ''' <summary>
-    ''' Returns the name and attributes of a node within 9 px of the spot on both axes, using the
-    ''' zoom from the last drawOsmLayer call. If several nodes match, the last one in NodeList wins.
+    ''' Returns the name and attributes of a node within 9 px of the spot on both axes. The spot is
+    ''' in the pixels that the last drawOsmLayer call drew, counted from its tile's corner, at its
+    ''' zoom. If several nodes match, the last one in NodeList wins.
     ''' </summary>
     Public Function osmInfo(ByVal mouseX As Integer, ByVal mouseY As Integer) As String
         Dim i, ii As Integer
@@ -517,6 +526,8 @@ Public Class OSMFile
         Dim ptX, ptY As Integer
 
         returnString = ""
+        offX = tile_x
+        offY = tile_y
         If (Not NodeList Is Nothing) Then
             For i = 0 To NodeList.GetLength(0) - 1
                 getXYPosition(NodeList(i).position, offX, offY, ptX, ptY)

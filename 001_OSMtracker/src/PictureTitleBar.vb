@@ -348,15 +348,18 @@ Partial Public Class PictureTitleBar
 
         ' now draw the string
         Dim fontText As New Font("Arial", 10, FontStyle.Bold)
+        Dim textBrush As New SolidBrush(currentColor)
 
         ' dropshadow
         g.DrawString(currentMessage, fontText, blackBrush, 26, 3)
         ' Drawn after the black copy, which sits one pixel right and down, so the shadow lies
         ' behind. An x of 25 leaves room for the logo at x 2.
-        g.DrawString(currentMessage, fontText, New SolidBrush(currentColor), 25, 2)
+        g.DrawString(currentMessage, fontText, textBrush, 25, 2)
         ' The background fill stops one row short, so this line owns the bottom pixel row.
         g.DrawLine(noFixPen, 0, Me.Height - 1, Me.Width, Me.Height - 1)
         g.Dispose()
+        fontText.Dispose()
+        textBrush.Dispose()
         If isConnected Then
             ' next bar
             barNumber += 1
@@ -376,6 +379,7 @@ Partial Public Class PictureTitleBar
     ''' </summary>
     Private Sub PictureTitleBar_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Cleared so the next Repaint or OnPaint builds a bitmap of the new size.
+        If doubleBuffer IsNot Nothing Then doubleBuffer.Dispose()
         doubleBuffer = Nothing
     End Sub
 

@@ -6,6 +6,8 @@ Public Class SettingsGPS
 
 
     Public Sub PopulatecomList(ByVal currentComPort As String, ByVal currentBaudRate As Integer)
+        ' Kept when OK finds no baud rate picked.
+        Baudrate = currentBaudRate
 
         'Add available ports to combobox
         Me.cmbComPorts.Items.Clear()
@@ -61,7 +63,7 @@ Public Class SettingsGPS
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' Values go into public fields so the caller can read them after OK.
         CommName = Me.cmbComPorts.Text
-        Baudrate = CInt(Me.cmbBaudrate.Text)
+        If IsNumeric(Me.cmbBaudrate.Text) Then Baudrate = CInt(Me.cmbBaudrate.Text)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

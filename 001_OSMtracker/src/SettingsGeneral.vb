@@ -15,6 +15,7 @@ Public Class SettingsGeneral
                 If .ShowDialog() = DialogResult.OK Then
                     lblStorageFolder.Text = .SelectedElement
                 End If
+                .Dispose()
             End With
         End If
 

@@ -27,8 +27,8 @@ Public Class frmButtonView
             If tmpButton IsNot Nothing Then
                 Form1.logic.HandleButtonAction(tmpButton)
             End If
-        Else
-            ' Handle other keys (from the KeyAction file)
+        ElseIf e.KeyCode >= Keys.A AndAlso e.KeyCode <= Keys.Z Then
+            ' Handle letter keys (from the KeyAction file); only their key codes are characters.
             Dim keyCode As Char
             Dim tmpKey As KeyAction
             If e.Shift Then ' keycode is uppercase if shift is enabled

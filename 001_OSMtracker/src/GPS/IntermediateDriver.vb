@@ -142,6 +142,11 @@ Public Class IntermediateDriver
                 RaiseConnected()
             Else
                 gpsConnected = False
+                ' No event thread runs to close the two events, so they are closed here.
+                CloseHandle(stopHandle)
+                CloseHandle(newPositionHandle)
+                stopHandle = IntPtr.Zero
+                newPositionHandle = IntPtr.Zero
             End If
 
         End If
@@ -151,7 +156,8 @@ Public Class IntermediateDriver
 
     ''' <summary>
     ''' Closes the device first, then signals the stop event. The event thread, not this method,
-    ''' closes both event handles.
+    ''' closes both event handles; this method waits for it to end, so that a Connect right after
+    ''' starts a new thread and the old one closes none of the new handles.
     ''' </summary>
     Public Overrides Sub Disconnect()
         If gpsDeviceHandle <> IntPtr.Zero Then
@@ -161,6 +167,8 @@ Public Class IntermediateDriver
         End If
         If stopHandle <> IntPtr.Zero Then
             UnmanagedMutex.SetEvent(stopHandle)
+            Dim eventThread As Threading.Thread = eventHandlerThread
+            If eventThread IsNot Nothing AndAlso eventThread IsNot Threading.Thread.CurrentThread Then eventThread.Join()
         End If
         gpsConnected = False
         RaiseDisconnected()

@@ -79,7 +79,7 @@ Public Class ButtonEditorTests
         Dim file As String = SampleFile()
         Dim links As String = "<button id=""1"" gotoPage=""2"">__goto</button><button id=""2"" gotoPage=""4"">__goto</button>" &
             "<button id=""3"">amenity=cafe</button><button id=""4"">amenity=pub</button><button id=""12"" gotoPage=""5"">__goto</button>"
-        System.IO.File.WriteAllText(file, "<pages><page id=""1"" title=""A"">" & links & "</page><page id=""2"" title=""B"" />" &
+        System.IO.File.WriteAllText(file, "<pages><page id=""1"" title=""A"" gotoPage=""5"">" & links & "</page><page id=""2"" title=""B"" />" &
             "<page id=""3"" title=""C"" /><page id=""4"" title=""D"" /><page id=""5"" title=""E"" /></pages>")
         Dim form As BE.ButtonEditorMain = Browse(file)
         Dim gotoPages As Func(Of String) = Function() String.Join(",", BE.ButtonXML.Pages(1).Buttons.Values.Select(Function(b) b.GotoPage))
@@ -96,6 +96,7 @@ Public Class ButtonEditorTests
         form.btnUp.PerformClick()
         Assert.Equal("D", BE.ButtonXML.Pages(4).Title)
         Assert.Equal("2,4,0,0,3", gotoPages())
+        Assert.Equal(3, BE.ButtonXML.Pages(1).GotoPage)
         form.Close()
     End Sub
 

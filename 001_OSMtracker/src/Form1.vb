@@ -163,6 +163,7 @@ Public Class Form1
                     first = False
                 End If
             Next
+            trackPen.Dispose()
         End If
 
         If logic.POIs IsNot Nothing Then
@@ -172,6 +173,7 @@ Public Class Form1
                 g.DrawEllipse(waypointPen, p.X - 6, p.Y - 6, 12, 12)
                 logic.POIs.drawIcon(g, "", p.X, p.Y, waypoint.Name, waypoint.Name)
             Next
+            waypointPen.Dispose()
             If logic.PaintPOIs Then
                 ' drawOsmLayer draws relative to a tile's corner: shift the drawing to that corner.
                 g.TranslateTransform(CSng(layerTileX * 256 - mapLeft), CSng(layerTileY * 256 - mapTop))

@@ -510,6 +510,7 @@ Public Class OSMFile
                 End If
             Next i
         End If
+        p.Dispose()
 
     End Sub
 

@@ -104,6 +104,7 @@ Public Class ButtonEditorMain
                 p_new.Add(p2.ID, p2)
             Next
             For Each p2 In p_new.Values
+                If p2.GotoPage > lstPagesIndex Then p2.GotoPage -= 1
                 For Each j As Integer In p2.Buttons.Keys
                     If p2.Buttons.ContainsKey(j) AndAlso p2.Buttons.Item(j).GotoPage > lstPagesIndex Then
                         p2.Buttons.Item(j).GotoPage -= 1
@@ -210,6 +211,15 @@ Public Class ButtonEditorMain
                     p.Buttons.Item(j).GotoPage = p1.ID
                 End If
             Next
+        Next
+
+        ' Each page's own goto page follows the swap as well.
+        For Each p As Page In p_new.Values
+            If p.GotoPage = p1.ID Then
+                p.GotoPage = p2.ID
+            ElseIf p.GotoPage = p2.ID Then
+                p.GotoPage = p1.ID
+            End If
         Next
 
         ButtonXML.Pages = p_new

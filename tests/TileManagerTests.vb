@@ -88,7 +88,7 @@ Public Class TileManagerTests
         list.SelectedIndex = 1
         form.Controls("txtLat").Text = "52.52"
         form.Controls("txtLon").Text = "13,40"
-        CType(form.Controls("radian"), NumericUpDown).Value = 2
+        CType(form.Controls("radius"), NumericUpDown).Value = 2
         CType(form.Controls("zoom"), NumericUpDown).Value = 14
         Dim getButton As System.Windows.Forms.Button = CType(form.Controls("Button5"), System.Windows.Forms.Button)
         getButton.PerformClick()

@@ -131,9 +131,7 @@ ByRef lpszOutData As VideoPowerManagement) As Integer
 
         Dim currentState As PowerState
         ' A nonzero return means BKL1: could not be queried, so nothing changes.
-        Dim i As Integer = GetDevicePower("BKL1:", POWER_NAME, currentState)
-
-        If i <> 0 Then
+        If GetDevicePower("BKL1:", POWER_NAME, currentState) <> 0 Then
             MessageBox.Show("Function not supported by your device.")
             Return
         End If
@@ -148,7 +146,7 @@ ByRef lpszOutData As VideoPowerManagement) As Integer
             GetDevicePower("BKL1:", POWER_NAME, currentState)
 
             If currentState = PowerState.D0 OrElse currentState = PowerState.D1 Then
-                SetDevicePower("BKL1:", 1, PowerState.D4)
+                SetDevicePower("BKL1:", POWER_NAME, PowerState.D4)
             End If
         Else
 
@@ -190,11 +188,11 @@ ByRef lpszOutData As VideoPowerManagement) As Integer
     ''' <summary>
     ''' Repeated calls with the same value return early, so at most one timer exists.
     ''' </summary>
-    Private Shared nextTouch As Boolean = False
+    Private Shared preventionOn As Boolean = False
     Private Shared noSleepTimer As Threading.Timer = Nothing
 
     Public Shared Sub PreventSleepMode(ByVal prevent As Boolean)
-        If nextTouch = prevent Then Return
+        If preventionOn = prevent Then Return
         If prevent Then
             ' Fires at once, then every 30000 ms (30 s). The shared field keeps the timer from
             ' being collected.
@@ -205,13 +203,13 @@ ByRef lpszOutData As VideoPowerManagement) As Integer
                 noSleepTimer = Nothing
             End If
         End If
-        nextTouch = prevent
+        preventionOn = prevent
 
     End Sub
 
     Public Shared ReadOnly Property IsPreventionOn() As Boolean
         Get
-            Return nextTouch
+            Return preventionOn
         End Get
     End Property
 

@@ -74,8 +74,7 @@ Public MustInherit Class GPXFile
         End Function
 
         Public Function GetPosition() As MAP_POSITION
-            Dim mp As New MAP_POSITION(Latitude, Longitude)
-            Return mp
+            Return New MAP_POSITION(Latitude, Longitude)
         End Function
 
         ''' <summary>

@@ -71,106 +71,106 @@ Public Class OSMFile
     ''' Accepts either "tracker=&lt;type&gt;" from drawIcon or "key=value" from a parsed tag.
     ''' Returns a path relative to iconPath, or defName when nothing matches.
     ''' </summary>
-    Private Function IconNameResolve(ByVal pAttr0 As String, ByVal defName As String) As String
+    Private Function IconNameResolve(ByVal tag As String, ByVal defName As String) As String
         Dim iconName As String
 
         iconName = defName
 
-        If pAttr0.StartsWith("tracker=") Then
+        If tag.StartsWith("tracker=") Then
             ' Tracker types are lower-cased first, so "ATM" and "atm" both match. The tag branch
             ' below compares case-sensitively.
-            pAttr0 = Replace(pAttr0, "tracker=", "").ToLower
-            If (pAttr0 = "atm") Then
+            tag = Replace(tag, "tracker=", "").ToLower
+            If (tag = "atm") Then
                 iconName = "money" & IO.Path.DirectorySeparatorChar & "atm.png"
-            ElseIf (pAttr0 = "bank") Then
+            ElseIf (tag = "bank") Then
                 iconName = "money" & IO.Path.DirectorySeparatorChar & "bank.png"
-            ElseIf (pAttr0 = "taxi") Then
+            ElseIf (tag = "taxi") Then
                 iconName = "transport" & IO.Path.DirectorySeparatorChar & "taxi.png"
-            ElseIf (pAttr0 = "bus") Then
+            ElseIf (tag = "bus") Then
                 iconName = "transport" & IO.Path.DirectorySeparatorChar & "bus.png"
-            ElseIf (pAttr0 = "fuel") Then
+            ElseIf (tag = "fuel") Then
                 iconName = "vehicle" & IO.Path.DirectorySeparatorChar & "fuel_station.png"
-            ElseIf (pAttr0 = "hotel") Then
+            ElseIf (tag = "hotel") Then
                 iconName = "accommodation" & IO.Path.DirectorySeparatorChar & "hotel.png"
-            ElseIf (pAttr0 = "restaurant") Then
+            ElseIf (tag = "restaurant") Then
                 iconName = "food" & IO.Path.DirectorySeparatorChar & "restaurant.png"
-            ElseIf (pAttr0 = "fast food") Then
+            ElseIf (tag = "fast food") Then
                 iconName = "food" & IO.Path.DirectorySeparatorChar & "fastfood.png"
-            ElseIf (pAttr0 = "shop") Then
+            ElseIf (tag = "shop") Then
                 iconName = "shopping.png"
-            ElseIf (pAttr0 = "supermarket") Then
+            ElseIf (tag = "supermarket") Then
                 iconName = "shopping.png"
-            ElseIf (pAttr0 = "bakery") Then
+            ElseIf (tag = "bakery") Then
                 iconName = "shopping" & IO.Path.DirectorySeparatorChar & "groceries" & IO.Path.DirectorySeparatorChar & "bakery.png"
-            ElseIf (pAttr0 = "butcher") Then
+            ElseIf (tag = "butcher") Then
                 iconName = "shopping" & IO.Path.DirectorySeparatorChar & "groceries" & IO.Path.DirectorySeparatorChar & "butcher.png"
-            ElseIf (pAttr0 = "sport") Then
+            ElseIf (tag = "sport") Then
                 iconName = "sport.png"
-            ElseIf (pAttr0 = "pharmacy") Then
+            ElseIf (tag = "pharmacy") Then
                 iconName = "health" & IO.Path.DirectorySeparatorChar & "pharmacy.png"
-            ElseIf (pAttr0 = "viewpoint") Then
+            ElseIf (tag = "viewpoint") Then
                 iconName = "sightseeing" & IO.Path.DirectorySeparatorChar & "viewpoint.png"
-            ElseIf (pAttr0 = "informat.") Then
+            ElseIf (tag = "informat.") Then
                 iconName = "misc" & IO.Path.DirectorySeparatorChar & "information.png"
-            ElseIf (pAttr0.StartsWith("max")) Then
+            ElseIf (tag.StartsWith("max")) Then
                 iconName = "vehicle" & IO.Path.DirectorySeparatorChar & "restrictions.png"
             ElseIf (iconName = defName) Then
-                If File.Exists(iconPath & "tracker" & IO.Path.DirectorySeparatorChar & pAttr0 & ".png") Then
-                    iconName = "tracker" & IO.Path.DirectorySeparatorChar & pAttr0 & ".png"
+                If File.Exists(iconPath & "tracker" & IO.Path.DirectorySeparatorChar & tag & ".png") Then
+                    iconName = "tracker" & IO.Path.DirectorySeparatorChar & tag & ".png"
                 End If
             End If
 
         Else
             ' These checks are independent Ifs. Only an exact value matches, apart from the
             ' maxspeed prefix, and any other value keeps the caller's default.
-            If (pAttr0 = "amenity=atm") Then
+            If (tag = "amenity=atm") Then
                 iconName = "money" & IO.Path.DirectorySeparatorChar & "atm.png"
             End If
-            If (pAttr0 = "amenity=bank") Then
+            If (tag = "amenity=bank") Then
                 iconName = "money" & IO.Path.DirectorySeparatorChar & "bank.png"
             End If
-            If (pAttr0 = "amenity=restaurant") Then
+            If (tag = "amenity=restaurant") Then
                 iconName = "food" & IO.Path.DirectorySeparatorChar & "restaurant.png"
             End If
-            If (pAttr0 = "amenity=fast_food") Then
+            If (tag = "amenity=fast_food") Then
                 iconName = "food" & IO.Path.DirectorySeparatorChar & "fastfood.png"
             End If
-            If (pAttr0 = "amenity=taxi") Then
+            If (tag = "amenity=taxi") Then
                 iconName = "transport" & IO.Path.DirectorySeparatorChar & "taxi.png"
             End If
-            If (pAttr0 = "amenity=bus_station") Then
+            If (tag = "amenity=bus_station") Then
                 iconName = "transport" & IO.Path.DirectorySeparatorChar & "bus.png"
             End If
-            If (pAttr0 = "highway=fuel") Then
+            If (tag = "highway=fuel") Then
                 iconName = "vehicle" & IO.Path.DirectorySeparatorChar & "fuel_station.png"
             End If
-            If (pAttr0 = "tourism=information") Then
+            If (tag = "tourism=information") Then
                 iconName = "misc" & IO.Path.DirectorySeparatorChar & "information.png"
             End If
-            If (pAttr0 = "tourism=viewpoint") Then
+            If (tag = "tourism=viewpoint") Then
                 iconName = "sightseeing" & IO.Path.DirectorySeparatorChar & "viewpoint.png"
             End If
-            If (pAttr0 = "tourism=hotel") Then
+            If (tag = "tourism=hotel") Then
                 iconName = "accommodation" & IO.Path.DirectorySeparatorChar & "hotel.png"
             End If
             ' Matches only a shop tag with an empty value. Other shop values keep the
             ' "shopping.png" default passed by parseNodeKey.
-            If (pAttr0 = "shop=") Then
+            If (tag = "shop=") Then
                 iconName = "shopping.png"
             End If
-            If (pAttr0 = "shop=supermarket") Then
+            If (tag = "shop=supermarket") Then
                 iconName = "shopping.png"
             End If
-            If (pAttr0 = "shop=bakery") Then
+            If (tag = "shop=bakery") Then
                 iconName = "shopping" & IO.Path.DirectorySeparatorChar & "groceries" & IO.Path.DirectorySeparatorChar & "bakery.png"
             End If
-            If (pAttr0 = "shop=butcher") Then
+            If (tag = "shop=butcher") Then
                 iconName = "shopping" & IO.Path.DirectorySeparatorChar & "groceries" & IO.Path.DirectorySeparatorChar & "butcher.png"
             End If
-            If (pAttr0 = "sport=multi") Then
+            If (tag = "sport=multi") Then
                 iconName = "sport.png"
             End If
-            If (pAttr0.StartsWith("maxspeed=")) Then
+            If (tag.StartsWith("maxspeed=")) Then
                 iconName = "vehicle" & IO.Path.DirectorySeparatorChar & "restrictions.png"
             End If
 
@@ -230,13 +230,10 @@ Public Class OSMFile
     ''' throws, and load catches it.
     ''' </summary>
     Private Function str2single(ByVal fStr As String) As Single
-        Dim f As Single
         fStr = fStr.Replace(",", ".")
 
         'depends on regional and language settings
-        f = Convert.ToSingle(fStr, myCultureInfo)
-
-        Return f
+        Return Convert.ToSingle(fStr, myCultureInfo)
     End Function
 
 
@@ -370,7 +367,7 @@ Public Class OSMFile
     End Function
 
 
-    'local function of drawOsmLayer()
+    'local function of drawOsmLayer() and osmInfo()
     'transform node position into xy image location
     Private Sub getXYPosition(ByVal myPos As osmPos, ByVal x As Integer, ByVal y As Integer, _
                               ByRef xpos As Integer, ByRef ypos As Integer)

@@ -242,9 +242,9 @@ Partial Public Class PictureTitleBar
         g.FillRectangle(backgroundBrush, 0, 0, Me.Width, Me.Height - 1)
 
         ' set up the bar colors
-        Dim backgroundBarBrush As SolidBrush
+        Dim filledBarBrush As SolidBrush
         Dim outlinePen As Pen
-        Dim barBrush As SolidBrush
+        Dim emptyBarBrush As SolidBrush
         Dim activePen As Pen
 
         ' Set up the variables depending on the state
@@ -252,8 +252,8 @@ Partial Public Class PictureTitleBar
             ' Filled bars take the state color and unfilled bars blend into the background.
             ' Without a GPS, filled and unfilled bars are both black.
             If isFixed Then
-                backgroundBarBrush = connectedBrush
-                barBrush = backgroundBrush
+                filledBarBrush = connectedBrush
+                emptyBarBrush = backgroundBrush
                 outlinePen = connectedPen
                 If trackingEnabled Then
                     activePen = connectedActivePen
@@ -261,8 +261,8 @@ Partial Public Class PictureTitleBar
                     activePen = connectedActiveNoTrackingPen
                 End If
             Else
-                backgroundBarBrush = noFixBrush
-                barBrush = backgroundBrush
+                filledBarBrush = noFixBrush
+                emptyBarBrush = backgroundBrush
                 outlinePen = noFixPen
                 If trackingEnabled Then
                     activePen = noFixActivePen
@@ -272,8 +272,8 @@ Partial Public Class PictureTitleBar
             End If
         Else
             ' no GPS connection
-            backgroundBarBrush = blackBrush
-            barBrush = noGpsBrush
+            filledBarBrush = blackBrush
+            emptyBarBrush = noGpsBrush
             outlinePen = noGpsPen
             activePen = noGpsActivePen
         End If
@@ -282,9 +282,9 @@ Partial Public Class PictureTitleBar
         Dim i As Integer
         For i = 0 To 4
             If satellitesInUse >= satInUseCounts(i) Then
-                g.FillRectangle(backgroundBarBrush, bars(i))
+                g.FillRectangle(filledBarBrush, bars(i))
             Else
-                g.FillRectangle(barBrush, bars(i))
+                g.FillRectangle(emptyBarBrush, bars(i))
             End If
 
             ' Draw the outline of the active bar

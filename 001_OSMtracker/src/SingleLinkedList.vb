@@ -94,7 +94,7 @@ Public Class SingleLinkedList(Of T)
         Return False
     End Function
 
-    ' remove last item - returns false if there is no item to remove
+    ' remove last item - throws ArgumentOutOfRangeException if there is no item to remove
     Public Function RemoveLast() As Boolean
         ' With Count 0 the index is -1, which Remove rejects with ArgumentOutOfRangeException.
         Return Remove(Count - 1)

@@ -29,7 +29,7 @@ Public Class SoundPlayer
         End Set
     End Property
 
-    ' change so it uses a counter so you can nest this messages
+    ' Mute and UnMute calls nest: a counter keeps the depth
     Private Sub Mute()
         muteCounter = muteCounter + 1
         If muteCounter > 0 Or Not soundEnabled Then

@@ -7,9 +7,9 @@ Public Class GPXToolMain
     ''' step ends without writing anything, and a load or import error shows a message and stops.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim xmlApp As New xml.XmlDocument
+        Dim trackDoc As New xml.XmlDocument
         ' Keeps Load from fetching external DTDs or entities that the track file references.
-        xmlApp.XmlResolver = Nothing
+        trackDoc.XmlResolver = Nothing
         With OpenFileDialog1
             .Filter = "osmtracker trackpoint gpx-files (*-tp.gpx)|*-tp.gpx"
             .FilterIndex = 2
@@ -18,12 +18,7 @@ Public Class GPXToolMain
 
         If OpenFileDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Try
-                xmlApp.Load(OpenFileDialog1.FileName)
-                Dim ns As New XmlNamespaceManager(xmlApp.NameTable)
-
-                ns.AddNamespace("gpx", "http://www.topografix.com/GPX/1/1")
-                ns.AddNamespace("xsi", "http://www.w3.org/2001/XMLSchema-instance")
-                ns.AddNamespace("xsi:schemaLocation", "http://www.topografix.com/GPX/1/0 http://www.topografix.com/GPX/1/0/gpx.xsd")
+                trackDoc.Load(OpenFileDialog1.FileName)
             Catch ex As Exception
                 MsgBox("Could not load file.", MsgBoxStyle.Exclamation)
                 Exit Sub
@@ -35,31 +30,31 @@ Public Class GPXToolMain
             End With
             If OpenFileDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 
-                Dim xmlTP As XmlNodeList
+                Dim waypoints As XmlNodeList
                 Try
-                    Dim xmlApp2 As New xml.XmlDocument
-                    xmlApp2.XmlResolver = Nothing
-                    xmlApp2.Load(OpenFileDialog1.FileName)
+                    Dim waypointDoc As New xml.XmlDocument
+                    waypointDoc.XmlResolver = Nothing
+                    waypointDoc.Load(OpenFileDialog1.FileName)
 
-                    Dim ns2 As New XmlNamespaceManager(xmlApp.NameTable)
+                    Dim ns As New XmlNamespaceManager(trackDoc.NameTable)
 
-                    ns2.AddNamespace("gpx", "http://www.topografix.com/GPX/1/1")
-                    ns2.AddNamespace("xsi", "http://www.w3.org/2001/XMLSchema-instance")
-                    ns2.AddNamespace("xsi:schemaLocation", "http://www.topografix.com/GPX/1/0 http://www.topografix.com/GPX/1/0/gpx.xsd")
+                    ns.AddNamespace("gpx", "http://www.topografix.com/GPX/1/1")
+                    ns.AddNamespace("xsi", "http://www.w3.org/2001/XMLSchema-instance")
+                    ns.AddNamespace("xsi:schemaLocation", "http://www.topografix.com/GPX/1/0 http://www.topografix.com/GPX/1/0/gpx.xsd")
 
                     ' Matches wpt elements in the GPX 1.1 namespace only. A waypoint file in
                     ' another namespace yields zero nodes, so the track is saved unchanged.
-                    xmlTP = xmlApp2.SelectNodes("//gpx:wpt", ns2)
+                    waypoints = waypointDoc.SelectNodes("//gpx:wpt", ns)
 
                     Windows.Forms.Cursor.Current = Cursors.Default
-                    MsgBox("start importing nodes: " & xmlTP.Count)
+                    MsgBox("start importing nodes: " & waypoints.Count)
                     Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
-                    For Each c As XmlElement In xmlTP
+                    For Each c As XmlElement In waypoints
                         ' ImportNode makes a deep copy owned by the track document, because
                         ' appending the other document's node directly would throw. The copies go
                         ' after the root's existing children.
-                        xmlApp.DocumentElement.AppendChild(xmlApp.ImportNode(c, True))
+                        trackDoc.DocumentElement.AppendChild(trackDoc.ImportNode(c, True))
                     Next
                 Catch ex As Exception
                     MsgBox("Could not load file.", MsgBoxStyle.Exclamation)
@@ -77,7 +72,7 @@ Public Class GPXToolMain
                     Try
                         ' This is the only write. An input file changes only if it is chosen as
                         ' the target.
-                        xmlApp.Save(SaveFileDialog1.FileName)
+                        trackDoc.Save(SaveFileDialog1.FileName)
                     Catch ex As Exception
                         MsgBox("Could not save file.", MsgBoxStyle.Exclamation)
                         Exit Sub

@@ -55,8 +55,7 @@ Public Class ButtonEditorMain
         Dim pageID As Integer = 0
         cmbMissingButtons.Items.Clear()
         If lstPages.SelectedIndex > -1 Then
-            Dim pageID_lstIndex As Object = lstPages.Items.Item(lstPages.SelectedIndex)
-            pageID = CInt(pageID_lstIndex)
+            pageID = CInt(lstPages.Items.Item(lstPages.SelectedIndex))
 
             Dim p As Page = ButtonXML.Pages.Item(pageID)
             txtTitle.Text = p.Title
@@ -77,13 +76,13 @@ Public Class ButtonEditorMain
     Private Sub btnDelPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelPage.Click
         ' A page is deleted only if no button links to it. Later pages then move down by one ID.
         If lstPages.SelectedIndex > - 1 Then
-            Dim lstPagesIndex As Integer = CInt(lstPages.Items.Item(lstPages.SelectedIndex))
+            Dim deletedPageID As Integer = CInt(lstPages.Items.Item(lstPages.SelectedIndex))
             
             Dim p As Page
             For i As Integer = 1 To ButtonXML.Pages.Count
                 p = ButtonXML.Pages.Item(i)
                 For Each j As Integer In p.Buttons.Keys
-                  If p.Buttons.ContainsKey(j) AndAlso p.Buttons.Item(j).GotoPage = lstPagesIndex Then
+                  If p.Buttons.ContainsKey(j) AndAlso p.Buttons.Item(j).GotoPage = deletedPageID Then
                       MsgBox("The page you want to delete is reverenced on page " & CStr(p.ID) & " in button " & CStr(j),MsgBoxStyle.Exclamation)
                       Return
                   End If
@@ -91,22 +90,22 @@ Public Class ButtonEditorMain
             Next
 
             Dim p_new As Pages = New Pages
-            For i As Integer = 1 To lstPagesIndex - 1
+            For i As Integer = 1 To deletedPageID - 1
                 p_new.Add(i, ButtonXML.Pages.Item(i))
             Next
 
             Dim p2 As Page
             ' Example: deleting page 3 of 5 makes pages 4 and 5 into 3 and 4, and a link to 5 on
             ' any page becomes 4.
-            For i As Integer = lstPagesIndex + 1 To ButtonXML.Pages.Count
+            For i As Integer = deletedPageID + 1 To ButtonXML.Pages.Count
                 p2 = ButtonXML.Pages.Item(i)
                 p2.ID -= 1
                 p_new.Add(p2.ID, p2)
             Next
             For Each p2 In p_new.Values
-                If p2.GotoPage > lstPagesIndex Then p2.GotoPage -= 1
+                If p2.GotoPage > deletedPageID Then p2.GotoPage -= 1
                 For Each j As Integer In p2.Buttons.Keys
-                    If p2.Buttons.ContainsKey(j) AndAlso p2.Buttons.Item(j).GotoPage > lstPagesIndex Then
+                    If p2.Buttons.ContainsKey(j) AndAlso p2.Buttons.Item(j).GotoPage > deletedPageID Then
                         p2.Buttons.Item(j).GotoPage -= 1
                     End If
                 Next
@@ -119,8 +118,6 @@ Public Class ButtonEditorMain
 
     Private Sub btnAddPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddPage.Click
         ' New IDs assume the existing IDs run from 1 to Count without gaps.
-        Dim newID As Integer = ButtonXML.Pages.Count + 1
-
         Dim p As New Page
         p.ID = ButtonXML.Pages.Count + 1
         p.Title = InputBox("Page Title", "New Page")
@@ -226,7 +223,7 @@ Public Class ButtonEditorMain
         LoadPages()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSavePageTitle.Click
+    Private Sub btnSavePageTitle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSavePageTitle.Click
         If ButtonXML.Pages.ContainsKey(ButtonXML.CurrentPageID) Then
             Dim p As Page = ButtonXML.Pages.Item(ButtonXML.CurrentPageID)
             ' A goto field that holds no integer is told, and the page is left as it was.
@@ -271,7 +268,7 @@ Public Class ButtonEditorMain
         End If
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         frmAbout.ShowDialog()
     End Sub
 

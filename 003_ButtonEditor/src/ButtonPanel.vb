@@ -143,7 +143,7 @@ Partial Public Class ButtonPanel
     ''' The measured text height is snapped to a bar height: 14 gives 16, and 20 gives 32. Auto-size
     ''' layout depends on the bar height, so a change re-lays out the current page.
     ''' </summary>
-    Private Sub AbjustPageNameBarHeight(ByVal h As Integer)
+    Private Sub AdjustPageNameBarHeight(ByVal h As Integer)
         If h = Me._PageNameBarHeight Then Exit Sub
         If h < 16 Then
             Me._PageNameBarHeight = 16
@@ -183,7 +183,7 @@ Partial Public Class ButtonPanel
         Dim str As String = "FONT HEIGHT MEASURE STRING"
         Dim fw As Integer
         Dim fh As Integer = iGr.MeasureString(str, Me.txtFont).ToSize.Height
-        AbjustPageNameBarHeight(fh)
+        AdjustPageNameBarHeight(fh)
 
         If Me.CurrentPage Is Nothing Then
             str = "No Page Selected"

@@ -37,7 +37,7 @@ Public Class ButtonPreview
     ''' CheckedChanged fires for both the button being unchecked and the one being checked. All
     ''' state is re-read from the controls, so repeated calls give the same result.
     ''' </summary>
-    Private Sub DisplayResolutionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayNETBOOK.CheckedChanged, DisplaySmartPhone.CheckedChanged, DisplayVGA.CheckedChanged, DisplaySQVGA.CheckedChanged, DisplayQVGA.CheckedChanged, DisplayLandscape.CheckedChanged, DisplayPortrait.CheckedChanged, DisplayLandscape.CheckedChanged
+    Private Sub DisplayResolutionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayNETBOOK.CheckedChanged, DisplaySmartPhone.CheckedChanged, DisplayVGA.CheckedChanged, DisplaySQVGA.CheckedChanged, DisplayQVGA.CheckedChanged, DisplayLandscape.CheckedChanged, DisplayPortrait.CheckedChanged
 
         If DisplayLandscape.Checked Then
             displayOrientation = Orientations.Landscape
@@ -61,10 +61,10 @@ Public Class ButtonPreview
             displayResolution = Resolutions.NETBOOK
         End If
 
-        ReArangeDevice()
+        RearrangeDevice()
     End Sub
 
-    Private Sub ReArangeDevice()
+    Private Sub RearrangeDevice()
         ButtonPanel1.Width = DisplaySizes(displayResolution, displayOrientation, 0)
         ButtonPanel1.Height = DisplaySizes(displayResolution, displayOrientation, 1)
     End Sub
@@ -72,8 +72,8 @@ Public Class ButtonPreview
     Private Sub ButtonPanel1_ButtonHitEx(ByRef button As Button) Handles ButtonPanel1.ButtonHitEx
         'Edits the button.
 
-        Dim EditButton As New EditButton(button)
-        EditButton.ShowDialog(ButtonEditorMain)
+        Dim editor As New EditButton(button)
+        editor.ShowDialog(ButtonEditorMain)
         ' Rebuilds the page after editing and keeps the current GPS fixed choice.
         ButtonPanel1.SetupPage(CheckBox1.Checked)
         ButtonEditorMain.UpdateHotKeysAndHwButtons()

@@ -17,7 +17,6 @@ Public Class ButtonsCollection
     End Property
 
     Public Sub Load(ByRef oButtons As XmlNode, ByVal storageFolder As String)
-        Dim appPath As String = EmbeddedRessourcesSVN.GetAppPath
         For Each oButton As XmlNode In oButtons.SelectNodes("button")
             Dim button As New Button
             button.Load(oButton, storageFolder)

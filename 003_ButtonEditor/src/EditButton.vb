@@ -114,8 +114,7 @@ Public Class EditButton
     Private Sub txtHotkey_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtHotkey.TextChanged
         hotkeyusedwarning.Text = ""
         If txtHotkey.Text.Length = 1 Then
-            Dim c() As Char = txtHotkey.Text.ToCharArray
-            Dim ka As New KeyAction(c(0))
+            Dim ka As New KeyAction(txtHotkey.Text(0))
             If ButtonXML.KeyActions.Contains(ka) Then
                 ka = ButtonXML.KeyActions.Find(ka).Value
                 ' A hotkey held by a button with the same tag raises no warning.

@@ -31,7 +31,7 @@ Partial Class Form1
         Me.Label9 = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
         Me.zoom = New System.Windows.Forms.NumericUpDown
-        Me.radian = New System.Windows.Forms.NumericUpDown
+        Me.radius = New System.Windows.Forms.NumericUpDown
         Me.Button5 = New System.Windows.Forms.Button
         Me.Label4 = New System.Windows.Forms.Label
         Me.MainMenu1 = New System.Windows.Forms.MainMenu
@@ -132,15 +132,15 @@ Partial Class Form1
         Me.zoom.TabIndex = 8
         Me.zoom.Value = New Decimal(New Integer() {5, 0, 0, 0})
         '
-        'radian
+        'radius
         '
-        Me.radian.Location = New System.Drawing.Point(78, 197)
-        Me.radian.Maximum = New Decimal(New Integer() {500, 0, 0, 0})
-        Me.radian.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.radian.Name = "radian"
-        Me.radian.Size = New System.Drawing.Size(58, 22)
-        Me.radian.TabIndex = 7
-        Me.radian.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.radius.Location = New System.Drawing.Point(78, 197)
+        Me.radius.Maximum = New Decimal(New Integer() {500, 0, 0, 0})
+        Me.radius.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.radius.Name = "radius"
+        Me.radius.Size = New System.Drawing.Size(58, 22)
+        Me.radius.TabIndex = 7
+        Me.radius.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'Button5
         '
@@ -179,7 +179,7 @@ Partial Class Form1
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(240, 268)
         Me.Controls.Add(Me.tileProvider)
-        Me.Controls.Add(Me.radian)
+        Me.Controls.Add(Me.radius)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.Button5)
         Me.Controls.Add(Me.zoom)
@@ -213,7 +213,7 @@ Partial Class Form1
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents zoom As System.Windows.Forms.NumericUpDown
-    Friend WithEvents radian As System.Windows.Forms.NumericUpDown
+    Friend WithEvents radius As System.Windows.Forms.NumericUpDown
     Friend WithEvents Button5 As System.Windows.Forms.Button
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu

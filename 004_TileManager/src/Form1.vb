@@ -50,7 +50,7 @@ Public Class Form1
             ' If only the longitude fails, the new latitude is already stored.
             Exit Sub
         End Try
-        myTileManager.DownloadTiles(Convert.ToInt32(radian.Value))
+        myTileManager.DownloadTiles(Convert.ToInt32(radius.Value))
 
     End Sub
 

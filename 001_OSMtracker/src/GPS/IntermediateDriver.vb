@@ -184,7 +184,7 @@ Public Class IntermediateDriver
 
         Dim handle_array_ptr As IntPtr
         ' Room for two handles, written at offsets 0 and IntPtr.Size below.
-        handle_array_ptr = UnmanagedMutex.LocalAlloc(GPS_VALID_ALTITUDE_WRT_SEA_LEVEL, IntPtr.Size * 2)
+        handle_array_ptr = UnmanagedMutex.LocalAlloc(LMEM_ZEROINIT, IntPtr.Size * 2)
 
         Marshal.WriteInt32(handle_array_ptr, 0, stopHandle.ToInt32)
         Marshal.WriteInt32(handle_array_ptr, IntPtr.Size, newPositionHandle.ToInt32)
@@ -224,23 +224,28 @@ Public Class IntermediateDriver
     Const GPS_VALID_ALTITUDE_WRT_ELLIPSOID As Integer = &H80
 
     ''' <summary>
+    ''' LocalAlloc flag: the memory is filled with zeros.
+    ''' </summary>
+    Const LMEM_ZEROINIT As Integer = &H40
+
+    ''' <summary>
     ''' Allocates a native buffer of dwSize bytes and copies version and size into it first. The
     ''' driver reads those two fields to decide which layout to fill.
     ''' </summary>
     Private Sub PollIntermediateDriver()
-        Dim gpsPosition As New _GPS_POSITION
-        gpsPosition.dwVersion = 1 'GPS_VERSION_1    
+        Dim nativePosition As New _GPS_POSITION
+        nativePosition.dwVersion = 1 'GPS_VERSION_1    
         If Not brokenStructSizeWM6 Then
-            gpsPosition.dwSize = Marshal.SizeOf(gpsPosition)
+            nativePosition.dwSize = Marshal.SizeOf(nativePosition)
         Else
             ' EnVision Mobile returns bad dwSize value in GPS struct
-            gpsPosition.dwSize = 376
+            nativePosition.dwSize = 376
         End If
 
         Dim pGPSPosition As IntPtr
-        pGPSPosition = UnmanagedMutex.LocalAlloc(GPS_VALID_ALTITUDE_WRT_SEA_LEVEL, gpsPosition.dwSize)
+        pGPSPosition = UnmanagedMutex.LocalAlloc(LMEM_ZEROINIT, nativePosition.dwSize)
         ' initialize the struct with version & size
-        Marshal.StructureToPtr(gpsPosition, pGPSPosition, False)
+        Marshal.StructureToPtr(nativePosition, pGPSPosition, False)
 
         ' 15000 is the maximum age in milliseconds; data older than 15 s is not accepted from the
         ' driver.
@@ -252,49 +257,49 @@ Public Class IntermediateDriver
             o = Marshal.PtrToStructure(pGPSPosition, GetType(_GPS_POSITION))
 
             If o Is Nothing Then
-                gpsPosition = New _GPS_POSITION()
+                nativePosition = New _GPS_POSITION()
             Else
-                gpsPosition = CType(o, _GPS_POSITION)
+                nativePosition = CType(o, _GPS_POSITION)
             End If
 
             ' FixQuality 0 means no valid position; 1 and 2 are stored directly as the FixType.
-            If (gpsPosition.FixQuality > 0) Then
+            If (nativePosition.FixQuality > 0) Then
                 If Not HasFix Then
-                    Me.gpsPosition.FixType = gpsPosition.FixQuality
+                    Me.gpsPosition.FixType = nativePosition.FixQuality
                     RaiseFixChanged()
                 End If
 
                 ' Only the seconds field is compared, so SyncTime runs once per new second value
                 ' rather than on every poll.
-                If (Me.gpsPosition.UTCTime.Second <> gpsPosition.stUTCTime.wSecond) Then
-                    Me.gpsPosition.SetUTCTime(gpsPosition.stUTCTime)
-                    SyncTime(gpsPosition.stUTCTime)
+                If (Me.gpsPosition.UTCTime.Second <> nativePosition.stUTCTime.wSecond) Then
+                    Me.gpsPosition.SetUTCTime(nativePosition.stUTCTime)
+                    SyncTime(nativePosition.stUTCTime)
                 End If
 
-                Me.gpsPosition.Speed = gpsPosition.flSpeed
-                Me.gpsPosition.SatelliteCount = gpsPosition.dwSatelliteCount
+                Me.gpsPosition.Speed = nativePosition.flSpeed
+                Me.gpsPosition.SatelliteCount = nativePosition.dwSatelliteCount
 
                 ' Sea-level altitude is preferred. Otherwise it is derived from the ellipsoid
                 ' altitude minus the geoid separation: for example, 100 m ellipsoid with 47 m
                 ' separation gives 53 m. If neither is valid, 0 is stored.
-                If (gpsPosition.dwValidFields And GPS_VALID_ALTITUDE_WRT_SEA_LEVEL) <> 0 Then
-                    Me.gpsPosition.AltitudeWRTSeaLevel = gpsPosition.flAltitudeWRTSeaLevel
-                ElseIf (gpsPosition.dwValidFields And GPS_VALID_ALTITUDE_WRT_ELLIPSOID) <> 0 Then
-                    Me.gpsPosition.AltitudeWRTSeaLevel = gpsPosition.flAltitudeWRTEllipsoid - Height.WGS84Separation(gpsPosition.dblLatitude, gpsPosition.dblLongitude)
+                If (nativePosition.dwValidFields And GPS_VALID_ALTITUDE_WRT_SEA_LEVEL) <> 0 Then
+                    Me.gpsPosition.AltitudeWRTSeaLevel = nativePosition.flAltitudeWRTSeaLevel
+                ElseIf (nativePosition.dwValidFields And GPS_VALID_ALTITUDE_WRT_ELLIPSOID) <> 0 Then
+                    Me.gpsPosition.AltitudeWRTSeaLevel = nativePosition.flAltitudeWRTEllipsoid - Height.WGS84Separation(nativePosition.dblLatitude, nativePosition.dblLongitude)
                 Else
                     Me.gpsPosition.AltitudeWRTSeaLevel = 0
                 End If
 
-                Me.gpsPosition.PositionDilutionOfPrecision = gpsPosition.flPositionDilutionOfPrecision
-                Me.gpsPosition.HorizontalDilutionOfPrecision = gpsPosition.flHorizontalDilutionOfPrecision
-                Me.gpsPosition.VerticalDilutionOfPrecision = gpsPosition.flVerticalDilutionOfPrecision
+                Me.gpsPosition.PositionDilutionOfPrecision = nativePosition.flPositionDilutionOfPrecision
+                Me.gpsPosition.HorizontalDilutionOfPrecision = nativePosition.flHorizontalDilutionOfPrecision
+                Me.gpsPosition.VerticalDilutionOfPrecision = nativePosition.flVerticalDilutionOfPrecision
 
                 ' PositionChanged fires only when heading, latitude or longitude change. Speed,
                 ' altitude and DOP are stored regardless but raise no event on their own.
-                If Bearing <> gpsPosition.flHeading OrElse Latitude <> gpsPosition.dblLatitude OrElse Longitude <> gpsPosition.dblLongitude Then
-                    Me.gpsPosition.Latitude = gpsPosition.dblLatitude
-                    Me.gpsPosition.Longitude = gpsPosition.dblLongitude
-                    Me.gpsPosition.Heading = gpsPosition.flHeading
+                If Bearing <> nativePosition.flHeading OrElse Latitude <> nativePosition.dblLatitude OrElse Longitude <> nativePosition.dblLongitude Then
+                    Me.gpsPosition.Latitude = nativePosition.dblLatitude
+                    Me.gpsPosition.Longitude = nativePosition.dblLongitude
+                    Me.gpsPosition.Heading = nativePosition.flHeading
 
                     RaisePositionChanged()
                 End If

@@ -188,7 +188,7 @@ Public Class OSMtrackerTests
     <Fact>
     Public Sub GPSSettingsKeepTheBaudRateWhenNoneIsPicked()
         Dim settings As New OSMtracker.SettingsGPS
-        settings.PopulatecomList("COM1", 1234)
+        settings.PopulateComList("COM1", 1234)
         settings.Show()
         settings.btnOK.PerformClick()
         Assert.Equal(DialogResult.OK, settings.DialogResult)

@@ -33,7 +33,7 @@ Public Class Form1
         AddHandler Application.Idle, AddressOf Application_Idle
     End Sub
 
-    ''' <summary>Shows the map (Nothing or MapView), the button view or the GPS view.</summary>
+    ''' <summary>Shows the map, the button view or the GPS view, and hides the other two.</summary>
     Public Sub ShowView(ByVal view As Control)
         MapView.Visible = view Is MapView
         ButtonView.Visible = view Is ButtonView

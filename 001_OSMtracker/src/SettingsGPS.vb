@@ -5,7 +5,7 @@ Public Class SettingsGPS
     Public Baudrate As Integer
 
 
-    Public Sub PopulatecomList(ByVal currentComPort As String, ByVal currentBaudRate As Integer)
+    Public Sub PopulateComList(ByVal currentComPort As String, ByVal currentBaudRate As Integer)
         ' Kept when OK finds no baud rate picked.
         Baudrate = currentBaudRate
 

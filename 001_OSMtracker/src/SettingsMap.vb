@@ -24,19 +24,19 @@ Public Class SettingsMap
     End Sub
 
     Private Sub trackColorPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trackColorPreview.Click
-        Dim ColorChooser As New ColorChooser
-        ColorChooser.SelectedColor = Me.trackColorPreview.BackColor
-        If ColorChooser.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Me.trackColorPreview.BackColor = ColorChooser.SelectedColor
+        Dim chooser As New ColorChooser
+        chooser.SelectedColor = Me.trackColorPreview.BackColor
+        If chooser.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Me.trackColorPreview.BackColor = chooser.SelectedColor
         End If
 
     End Sub
 
     Private Sub waypointColorPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles waypointColorPreview.Click
-        Dim ColorChooser As New ColorChooser
-        ColorChooser.SelectedColor = Me.waypointColorPreview.BackColor
-        If ColorChooser.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Me.waypointColorPreview.BackColor = ColorChooser.SelectedColor
+        Dim chooser As New ColorChooser
+        chooser.SelectedColor = Me.waypointColorPreview.BackColor
+        If chooser.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Me.waypointColorPreview.BackColor = chooser.SelectedColor
         End If
     End Sub
 

@@ -44,7 +44,7 @@ Public Class SettingsMapTileProvider
         minzoom.Items.Clear()
         maxzoom.Items.Clear()
 
-        For i As Integer = 0 To 19
+        For i As Integer = MIN_ZOOM To MAX_ZOOM
             minzoom.Items.Add(i)
             maxzoom.Items.Add(i)
         Next i

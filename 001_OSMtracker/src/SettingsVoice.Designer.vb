@@ -22,7 +22,7 @@ Partial Class SettingsVoice
         Me.MainMenu1 = New System.Windows.Forms.MainMenu()
         Me.btnOK = New System.Windows.Forms.MenuItem()
         Me.Label14 = New System.Windows.Forms.Label()
-        Me.cmbBitsPerSecond = New System.Windows.Forms.ComboBox()
+        Me.cmbBitsPerSample = New System.Windows.Forms.ComboBox()
         Me.Label13 = New System.Windows.Forms.Label()
         Me.cmbSamplesPerSecond = New System.Windows.Forms.ComboBox()
         Me.chkReplayLast = New System.Windows.Forms.CheckBox()
@@ -45,14 +45,14 @@ Partial Class SettingsVoice
         Me.Label14.Size = New System.Drawing.Size(119, 14)
         Me.Label14.Text = "Bits per second"
         '
-        'cmbBitsPerSecond
+        'cmbBitsPerSample
         '
-        Me.cmbBitsPerSecond.Items.Add("8")
-        Me.cmbBitsPerSecond.Items.Add("16")
-        Me.cmbBitsPerSecond.Location = New System.Drawing.Point(3, 110)
-        Me.cmbBitsPerSecond.Name = "cmbBitsPerSecond"
-        Me.cmbBitsPerSecond.Size = New System.Drawing.Size(170, 22)
-        Me.cmbBitsPerSecond.TabIndex = 2
+        Me.cmbBitsPerSample.Items.Add("8")
+        Me.cmbBitsPerSample.Items.Add("16")
+        Me.cmbBitsPerSample.Location = New System.Drawing.Point(3, 110)
+        Me.cmbBitsPerSample.Name = "cmbBitsPerSample"
+        Me.cmbBitsPerSample.Size = New System.Drawing.Size(170, 22)
+        Me.cmbBitsPerSample.TabIndex = 2
         '
         'Label13
         '
@@ -108,7 +108,7 @@ Partial Class SettingsVoice
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(176, 180)
         Me.Controls.Add(Me.Label14)
-        Me.Controls.Add(Me.cmbBitsPerSecond)
+        Me.Controls.Add(Me.cmbBitsPerSample)
         Me.Controls.Add(Me.Label13)
         Me.Controls.Add(Me.cmbSamplesPerSecond)
         Me.Controls.Add(Me.chkReplayLast)
@@ -123,7 +123,7 @@ Partial Class SettingsVoice
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
     Friend WithEvents btnOK As System.Windows.Forms.MenuItem
     Friend WithEvents Label14 As System.Windows.Forms.Label
-    Friend WithEvents cmbBitsPerSecond As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbBitsPerSample As System.Windows.Forms.ComboBox
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents cmbSamplesPerSecond As System.Windows.Forms.ComboBox
     Friend WithEvents chkReplayLast As System.Windows.Forms.CheckBox

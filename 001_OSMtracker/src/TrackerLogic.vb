@@ -108,7 +108,7 @@ Public Class TrackerLogic
         End Try
     End Sub
 
-    ''' <summary>The GPS raises its events on its own thread: they reach the windows through Invoke.</summary>
+    ''' <summary>The GPS raises its events on its own thread: they reach the windows through BeginInvoke.</summary>
     Private Sub OnWindowThread(ByVal action As MethodInvoker)
         If form.InvokeRequired Then
             form.BeginInvoke(action)
@@ -200,10 +200,10 @@ Public Class TrackerLogic
     Public Sub HandleButtonAction(ByVal button As Button)
         Sound.PlayClick(button.SoundFile)
         Dim tag As String = button.Tag
-        Dim wayPoint As Boolean = False
+        Dim addedWayPoint As Boolean = False
         If Not tag.StartsWith("_") Then
             AddWayPoint(tag, "")
-            wayPoint = True
+            addedWayPoint = True
         Else
             Select Case tag
                 Case "__next"
@@ -275,11 +275,11 @@ Public Class TrackerLogic
                     Dim text As String = InputBox("Text", "Custom waypoint")
                     If text <> "" Then
                         AddWayPoint(text, "")
-                        wayPoint = True
+                        addedWayPoint = True
                     End If
                 Case "_voicerec"
                     RecordVoice()
-                    wayPoint = True
+                    addedWayPoint = True
                 Case "__loadbtnfile"
                     ButtonXML.LoadButtons(Path.GetDirectoryName(button.ExecPath), Path.GetFileName(button.ExecPath))
                     ShowPage(1)
@@ -291,7 +291,7 @@ Public Class TrackerLogic
                     End Try
             End Select
         End If
-        If wayPoint Then
+        If addedWayPoint Then
             Dim page As Page = ButtonXML.Pages(ButtonXML.CurrentPageID)
             If page.GotoPage > 0 Then
                 ShowPage(page.GotoPage)
@@ -338,7 +338,7 @@ Public Class TrackerLogic
     Public Sub ShowGPSSettings()
         Dim dialog As New SettingsGPS
         dialog.drivermodell.Text = GPSDriver
-        dialog.PopulatecomList(GPSPort, GPSBaudrate)
+        dialog.PopulateComList(GPSPort, GPSBaudrate)
         dialog.cmbComPorts.Text = GPSPort
         If dialog.ShowDialog() = DialogResult.OK Then
             GPSDriver = dialog.drivermodell.Text
@@ -399,12 +399,12 @@ Public Class TrackerLogic
     Public Sub ShowVoiceSettings()
         Dim dialog As New SettingsVoice
         dialog.cmbSamplesPerSecond.Text = SamplesPerSecond.ToString()
-        dialog.cmbBitsPerSecond.Text = BitsPerSample.ToString()
+        dialog.cmbBitsPerSample.Text = BitsPerSample.ToString()
         dialog.chkReplayLast.Checked = ReplayRecording
         dialog.cmbMaxRecDuration.Text = MaxRecordSeconds.ToString()
         If dialog.ShowDialog() = DialogResult.OK Then
             SamplesPerSecond = CInt(dialog.cmbSamplesPerSecond.Text)
-            BitsPerSample = CInt(dialog.cmbBitsPerSecond.Text)
+            BitsPerSample = CInt(dialog.cmbBitsPerSample.Text)
             ReplayRecording = dialog.chkReplayLast.Checked
             MaxRecordSeconds = CInt(dialog.cmbMaxRecDuration.Text)
         End If

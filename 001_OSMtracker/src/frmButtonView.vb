@@ -28,17 +28,17 @@ Public Class frmButtonView
                 Form1.logic.HandleButtonAction(tmpButton)
             End If
         ElseIf e.KeyCode >= Keys.A AndAlso e.KeyCode <= Keys.Z Then
-            ' Handle letter keys (from the KeyAction file); only their key codes are characters.
-            Dim keyCode As Char
+            ' Handle letter keys (the hotkeys of buttons.xml); only their key codes are characters.
+            Dim hotKey As Char
             Dim tmpKey As KeyAction
             If e.Shift Then ' keycode is uppercase if shift is enabled
                 ' Letter key codes match uppercase characters, so Shift decides the case used for
                 ' the KeyAction lookup.
-                keyCode = Char.ToUpper(Chr(CInt(e.KeyCode)))
+                hotKey = Char.ToUpper(Chr(CInt(e.KeyCode)))
             Else
-                keyCode = Char.ToLower(Chr(CInt(e.KeyCode)))
+                hotKey = Char.ToLower(Chr(CInt(e.KeyCode)))
             End If
-            tmpKey = New KeyAction(keyCode)
+            tmpKey = New KeyAction(hotKey)
             ' Unmatched keys stay unhandled.
             If ButtonXML.KeyActions.Contains(tmpKey) Then
                 e.Handled = True
